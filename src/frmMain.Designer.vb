@@ -1,0 +1,6 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents tvMed As System.Windows.Forms.TreeView
+ 
+End Class
