@@ -572,7 +572,7 @@ Partial Public Class clsDBRep
     Friend Function UpdateDTLSOMDelete(ByRef dt As DataTable, Optional ByRef dTrans As SQLiteTransaction = Nothing) As Boolean
 
         Dim dbCom As SQLiteCommand
-        dbCom = New SQLiteCommand("Delete * FROM LeitsymptomeOfMedikament  WHERE LeitsymptomeOfMedikament.ID = ?", Me.ConMed)
+        dbCom = New SQLiteCommand("Delete FROM LeitsymptomeOfMedikament  WHERE LeitsymptomeOfMedikament.ID = ?", Me.ConMed)
         Dim dbAdapter As SQLiteDataAdapter
         dbAdapter = New SQLiteDataAdapter
 
@@ -604,7 +604,7 @@ Partial Public Class clsDBRep
     ''' </summary>
     Friend Function UpdateDTLSDelete(ByRef dtLS As DataTable, Optional ByRef dTrans As SQLiteTransaction = Nothing) As Integer
         Dim dbCom As SQLiteCommand
-        dbCom = New SQLiteCommand("Delete * from Leitsymptome where ID = ?", Me.ConMed)
+        dbCom = New SQLiteCommand("Delete from Leitsymptome where ID = ?", Me.ConMed)
         Dim dbAdapter As SQLiteDataAdapter
         dbAdapter = New SQLiteDataAdapter
         Dim _openHere As Boolean = False

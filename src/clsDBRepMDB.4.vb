@@ -114,6 +114,9 @@ Partial Public Class clsDBRepMDB
         End Try
     End Function
 
+    Dim cg As OleDbCommand
+    Dim cc As OleDbCommand
+    Dim ch As OleDbCommand
     ''' <summary>
     ''' Writes all pending inserts, updates and deletes of dt to Medikamente in one adapter
     ''' pass.
@@ -312,6 +315,19 @@ Partial Public Class clsDBRepMDB
         Return dt
     End Function
 
+    Dim cndelsympt2 As OleDbCommand
+    Dim pcndelsympt2Text As OleDbParameter
+    Dim pcndelsympt2KTID As OleDbParameter
+    Dim cndelsympt2IsNull2 As OleDbCommand
+    Dim pcndelsympt2IsNullText As OleDbParameter
+    Dim cudsomBedel As OleDbCommand
+    Dim pcudsomBedFirstID As OleDbParameter
+    Dim pcudsomBedID As OleDbParameter
+    Dim cdbysympt2sympt As OleDbCommand
+    Dim pcusomSymID As OleDbParameter
+    Dim dsomBed As OleDbCommand
+    Dim pdsombedSID As OleDbParameter
+    Dim cdsomBed As OleDbCommand
     'Erstes ID, dass gesehen wird, bleibt dann heißt doppelte Medikamente müssen vorher beseitigt werden
     Friend Function deletedoublesympt2(ByVal Text As String, ByVal KTID As Object, Optional ByRef dTrans As OleDbTransaction = Nothing) As Int32
         ' Merges symptoms sharing text and body part into the one with the lowest ID, then

@@ -21,7 +21,7 @@ Friend Class frmAddMed
 	End Sub
 	
 	Friend Sub InitLang()
-		modGlobal.InitLang(Me, Fenster.Medikament_Hinzufuegen)
+		modGlobal.InitLang(Me, 0)
 		' German uses "Nordevel.Net.T.chm". Another language, such as "English", uses
 		' "Nordevel.Net.T.English.chm".
 		Me.Help.HelpNamespace = "Nordevel.Net.T." & IIf(Language(True) = "Deutsch", "", Language(True) & ".") & "chm"

@@ -126,7 +126,7 @@ Friend Class frmImportDB
 
         blnBreak = False
         FileName = Me.txtFileName.Text
-        t = Timer
+        t = DateAndTime.Timer
         If (Dir(FileName) <> "") And (FileName <> "") Then
             Try
                 If Not clsDBSource Is Nothing Then
@@ -215,7 +215,7 @@ LabelCheck:
                                     ' duplicate": subtracting 5 gives the single action (7 becomes
                                     ' 2), which is stored in btnAlert and applied at once by
                                     ' running the loop again with blnExit set.
-                                    Case Is >= 6
+                                    Case Is >= CType(6, frmAlert.ExitCodes)
                                         btnAlert = CType(btnResult - 5, frmAlert.ExitCodes)
                                         btnResult = btnAlert
                                         blnExit = True
@@ -294,7 +294,7 @@ LabelCheck:
                         End If
                         ' lngCountMed is the number of source medicines, including those skipped
                         ' or declined.
-                        sLBLImport.Text = String.Format(GetLang("MedImportSuccessTime", "{0} Medikamente erfolgreich importiert!Zeit: {1} Sekunden!", "general"), lngCountMed, CDbl(Timer - t).ToString)
+                        sLBLImport.Text = String.Format(GetLang("MedImportSuccessTime", "{0} Medikamente erfolgreich importiert!Zeit: {1} Sekunden!", "general"), lngCountMed, CDbl(DateAndTime.Timer - t).ToString)
                         MsgBox(sLBLImport.Text)
                         _frmMain.RefreshTreeView()
                         ' The symptom view is refreshed only when that form is loaded.

@@ -57,13 +57,13 @@ Friend Class frmImportDBMDB
 
         cFrmImportDBMDB = Me
 
-        modGlobal.InitLang(cFrmImportDBMDB, Lang1)
+        modGlobal.InitLang(cFrmImportDBMDB, 0)
 
         Dim h As String
         ' The help file name is replaced only when the translation lookup returns text.
-        h = GetLang("Help", gHilfedateiName, cFrmImportDBMDB)
+        h = GetLang("Help", "Nordevel.Net.T." & If(Language(True) = "Deutsch", "", Language(True) & ".") & "chm", cFrmImportDBMDB)
         If Len(h) > 0 Then
-            Help.HelpNamespace = gHilfedateiName
+            Help.HelpNamespace = "Nordevel.Net.T." & If(Language(True) = "Deutsch", "", Language(True) & ".") & "chm"
         End If
         cdlg1.Filter = GetLang("cdlg1Filter", cdlg1.Filter, Me)
     End Sub
@@ -162,7 +162,7 @@ Friend Class frmImportDBMDB
         blnBreak = False
         strFilter = ""
         strFileName = txtFileName.Text
-        t = Timer
+        t = DateAndTime.Timer
 
         If Dir(strFileName) <> "" And strFileName <> "" Then
 
@@ -353,7 +353,7 @@ IMPORTEND:
                                 Throw New ApplicationException("_clsDBRep.dsRepTM.UpdateAll Error!", exproots)
                             End Try
                         End If
-                        sLBLImport.Text = String.Format(GetLang("MedImportSuccessTime", "{0} Medikamente erfolgreich importiert!Zeit: {1} Sekunden!", "general"), lngCountMed, (Timer - t).ToString)
+                        sLBLImport.Text = String.Format(GetLang("MedImportSuccessTime", "{0} Medikamente erfolgreich importiert!Zeit: {1} Sekunden!", "general"), lngCountMed, (DateAndTime.Timer - t).ToString)
                         MsgBox(sLBLImport.Text)
 
                         _frmMain.RefreshTreeView()
@@ -679,7 +679,7 @@ IMPORTEND:
     End Sub
 
     Private Sub frmImportDB_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
-        SaveSetting("nordevel", "frmImportDB", "Path", cdlg1.FileName)
+        SaveSetting("nordevel", "frmImportDBMDB", "Path", cdlg1.FileName)
         If Not clsDBSource Is Nothing Then
             If clsDBSource.ConMed.State <> ConnectionState.Closed Then
                 clsDBSource.ConMed.Close()

@@ -66,6 +66,7 @@ Partial Friend Class frmMain
     End Sub
 
     Private Sub colMenus_MenuContextMenu(ByRef Sender As Object, ByRef e As clscolMenus.MenuContextEventArgs) Handles colMenus.MenuContextMenu
+        _SelMenuFav = e.clsMenu
         _frmEditFav.EditFav(e.clsMenu)
     End Sub
     Private Sub colMenus_Menuselect(ByRef Sender As Object, ByRef e As clscolMenus.MenuSelectEventArgs) Handles colMenus.Menuselect

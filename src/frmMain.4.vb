@@ -14,7 +14,7 @@ On Error GoTo ErrHandler
 gStatus = "frmMain.mnuFavAdd_Click Start"
 
 Dim Med As dsRep.MedikamenteRow
-Dim mnu As FavoritenMenu.clsMenu
+Dim mnu As clsMenu
 Dim Favorite As dsRep.FavoritesRow
 If Not mSelNode Is Nothing Then
 
@@ -74,8 +74,8 @@ End Sub
 
         On Error GoTo ErrHandler
 gStatus = "frmMain.mnuFavAddFolder_Click Start"
-        Dim txt As String, Favorite As dsRep.FavFolderRow, mnu As FavoritenMenu.clsMenu
-        Dim mnuNew As FavoritenMenu.clsMenu
+        Dim txt As String, Favorite As dsRep.FavFolderRow, mnu As clsMenu
+        Dim mnuNew As clsMenu
         txt = InputBox(GetLang("Name", "Name", "general"), GetLang("Folder", "Ordner", "general"))
         ' InputBox returns "" on Cancel, so cancelling creates no folder.
         If txt <> "" Then

@@ -80,7 +80,7 @@ ErrHandler:
         Dim ID As Integer
         Dim oldkey As String = ""
 
-        t = Timer
+        t = DateAndTime.Timer
         Try
 
             Cursor = Cursors.WaitCursor
@@ -146,24 +146,7 @@ ErrHandler:
                 ' Node keys follow fixed patterns ("Med12", "Med12Sympt7SOM40", "Med12KT3").
                 ' UpdateSymptomKTID2 and DeleteDoublesInSOM look them up with Nodes.Find, so any
                 ' change must be made in all places.
-                MedNode = _RootNode.Nodes.Add("Med" & ID, Med.Name) ' Medikamenteknoten eintragen
-                MedNode.Tag = Med
-                MedNode.ImageIndex = 4
-
-                SNode = MedNode.Nodes.Add("Leitsymptome" & MedNode.Name, GetLang("CardSympt", "Leitsymptome", "general"))
-                SNode.Tag = Med
-                SNode.ImageIndex = 2
-                addLeitsymptomeT(SNode, Med) 'add Leitsymptome
-
-                SNode = MedNode.Nodes.Add("Symptome" & MedNode.Name, GetLang("Sympt", "Symptome", "general"))
-                If SNode Is Nothing Then
-                    Err.Raise(-2147220100, "frmMain.initTreeview", "Could not add SymptNOde to " & MedNode.Name)
-                Else
-                    SNode.ImageIndex = 3
-                    SNode.Tag = Med
-
-                    addSymptomeT(SNode, Med) 'add Symptome
-                End If
+                MedNode = addExistingMedNode(Med)
 
                 ' mCancel is checked once per medicament. A cancelled build keeps the medicaments
                 ' added so far and skips scrolling back to the old node.
@@ -198,7 +181,7 @@ ErrHandler:
         Catch ex As Exception
             HandleError(ex, "frmMain.initTreeview")
         Finally
-            gStatus = "Init Treeview lasted: " & Timer - t & " Seconds!"
+            gStatus = "Init Treeview lasted: " & DateAndTime.Timer - t & " Seconds!"
 
             ' Runs even when building failed, so EndUpdate always pairs with BeginUpdate and the
             ' form is enabled and shown again.
@@ -569,7 +552,7 @@ ErrHandler:
     'Deletes all dupplicate Sympt in all nodes? Get all moms for this eltern, sort after mediD
     'delete oldest: maybe have modifyied the SOM- Moms, but no the SOm-Rows
     'or modify daughters: nasty, stays a problem in DB, but only in rare cases...
-    Friend Function DeleteDoublesInSOM(ByVal FirstID As Integer, Optional ByRef SelNode As TreeNode = Nothing, Optional ByRef dtrans As SQLite.SQLiteTransaction = Nothing) As Integer
+    Friend Function DeleteDoublesInSOM(ByVal FirstID As Integer, Optional ByRef SelNode As TreeNode = Nothing, Optional ByRef dtrans As SQLiteTransaction = Nothing) As Integer
         ' Keeps the first link row of each medicament for symptom FirstID and deletes every
         ' further row of the same medicament, together with its tree node. This only works if the
         ' rows of one medicament arrive next to each other in lDT. Returns how many rows were

@@ -299,7 +299,7 @@ Partial Friend Class frmMain
                 If Not blnCopy Then
                     ' A move within this database deletes the old link and removes the source node
                     ' before the new link is inserted.
-                    _clsdbRep.DeleteLeitSymptomFromLSOM(SourceLSRow, CType(SourceLSNode.Parent.Tag, dsRep.MedikamenteRow), Nothing)
+                    _clsdbRep.DeleteLeitSymptomFromLSOM(SourceLSRow, CType(SourceLSNode.Parent.Tag, dsRep.MedikamenteRow), CType(Nothing, dsRep.LeitsymptomeOfMedikamentRow))
                     SourceLSNode.Remove()
                 End If
 

@@ -80,7 +80,7 @@ ERR_Renamed:
         Dim errText As String = "Status: " & gStatus & vbCrLf & "Fehler in _frmSearch.btnOK_Click" & vbCrLf & MakeErrText(Err)
 
         'Global Error Handling
-        If gErrHandling Then
+        If gDebug Then
             ' Abort ends the program. Retry and Ignore both go on to the log entry.
             If MsgBox(errText, MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.Critical, "Fehler! in Programmversion " & APPVersion()) = MsgBoxResult.Abort Then End
         End If

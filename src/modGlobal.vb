@@ -681,6 +681,13 @@ ErrHandler:
         Leitsymptom = 6
         KoerperTeil = 7
         Vergleichsmittel = 8
+        folderMeds = folderDatabase
+        bereich = folderDatabase
+        folderLeitsymptome = folderLeitsymptom
+        LSFolder = folderLeitsymptom
+        KTFolder = folderSymptom
+        KT = KoerperTeil
+        body = KoerperTeil
     End Enum
 
     Public Function GetPlatformType() As PlatFormTypes

@@ -1,0 +1,31 @@
+Option Strict Off
+Option Explicit On
+Friend Class frmInfo
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' The top-level main window; set by frmMain_Load.
+    ''' </summary>
+    Friend _frmMain As frmMain
+    ''' <summary>
+    ''' True while frmMain_Load shows the dialog at the start; frmMain has then already called
+    ''' InitLang, so Load does not call it again.
+    ''' </summary>
+    Friend blnDontCallInitlang As Boolean
+
+    Friend Sub InitLang()
+        ' Name and version are not translated; the label is emptied so InitLang passes it over.
+        lblVersion.Text = ""
+        Call modGlobal.InitLang(Me, 0)
+        lblVersion.Text = "Nordevel.Net.T" & vbNewLine & "Version " & APPVersion()
+    End Sub
+
+    Private Sub frmInfo_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        If Not blnDontCallInitlang Then InitLang()
+    End Sub
+
+    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
+        Me.Close()
+    End Sub
+
+End Class

@@ -1,0 +1,104 @@
+Imports System.IO
+Imports System.Threading
+
+''' <summary>
+''' Works the program as a user does: starts it once through My.MyApplication on a thread of its
+''' own, answers the start dialogs, and clicks and types in its windows from the test thread.
+''' </summary>
+Friend Module User
+    Private mPump As Control
+    Private mMain As frmMain
+
+    ''' <summary>The main window of the running program, started on first use.</summary>
+    Friend Function Main() As frmMain
+        If mMain Is Nothing Then StartProgram()
+        Return mMain
+    End Function
+
+    Private Sub StartProgram()
+        Dim ready As New ManualResetEvent(False)
+        Dim t As New Thread(Sub()
+                                mPump = New Control()
+                                mPump.CreateControl()
+                                Dim h = mPump.Handle
+                                ready.Set()
+                                Global.Nordevel.net.T.SQLITE.My.MyApplication.Main(New String() {})
+                            End Sub)
+        t.SetApartmentState(ApartmentState.STA)
+        t.IsBackground = True
+        t.Start()
+        ready.WaitOne()
+        ' The first start shows the info and licence dialogs; the user reads and accepts them.
+        Dim deadline = Now.AddSeconds(60)
+        Do
+            Dim f = Ui(Function() OpenForm("frmInfo"))
+            If f IsNot Nothing Then Click(f, "OK")
+            f = Ui(Function() OpenForm("frmLicense"))
+            If f IsNot Nothing Then Click(f, "Annehmen / Accept")
+            f = Ui(Function() OpenForm("MessageBoxForm"))
+            If f IsNot Nothing Then Click(f, "OK")
+            Dim m = Ui(Function() CType(OpenForm("frmMain"), frmMain))
+            If m IsNot Nothing AndAlso Ui(Function() m.tvMed.Nodes.Count > 0 AndAlso m.tvMed.Nodes(0).Name = "Root") Then
+                mMain = m
+                Exit Do
+            End If
+            If Now > deadline Then Throw New TimeoutException("The main window did not open: " & Global.Nordevel.net.T.SQLITE.My.MyProject.Application.Info.DirectoryPath & " / " & Microsoft.VisualBasic.Command() & " / " & Ui(Function() String.Join(", ", Application.OpenForms.Cast(Of Form).Select(Function(x) x.GetType().Name & "/" & x.Text & "/" & x.Visible))))
+            Thread.Sleep(200)
+        Loop
+    End Sub
+
+    ''' <summary>Runs f on the program's thread and returns its result.</summary>
+    Friend Function Ui(Of T)(ByVal f As Func(Of T)) As T
+        Return CType(mPump.Invoke(f), T)
+    End Function
+
+    Friend Sub Ui(ByVal a As Action)
+        mPump.Invoke(a)
+    End Sub
+
+    ''' <summary>Starts an action that opens a modal dialog and returns at once.</summary>
+    Friend Sub Start(ByVal a As Action)
+        mPump.BeginInvoke(a)
+    End Sub
+
+    Private Function OpenForm(ByVal typeName As String) As Form
+        For Each f As Form In Application.OpenForms
+            If f.GetType().Name = typeName AndAlso f.Visible Then Return f
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>Waits for the visible window of the given type, e.g. "frmAddLS" or "MessageBoxForm".</summary>
+    Friend Function WaitFor(ByVal typeName As String, Optional ByVal seconds As Integer = 20) As Form
+        Dim deadline = Now.AddSeconds(seconds)
+        Do
+            Dim f = Ui(Function() OpenForm(typeName))
+            If f IsNot Nothing Then Return f
+            If Now > deadline Then Throw New TimeoutException(typeName & " did not open.")
+            Thread.Sleep(100)
+        Loop
+    End Function
+
+    ''' <summary>Clicks the button with the given text on a window.</summary>
+    Friend Sub Click(ByVal f As Form, ByVal text As String)
+        Start(Sub() FindButton(f, text).PerformClick())
+        Thread.Sleep(100)
+    End Sub
+
+    Private Function FindButton(ByVal c As Control, ByVal text As String) As Button
+        For Each child As Control In c.Controls
+            If TypeOf child Is Button AndAlso child.Text.Replace("&", "") = text Then Return CType(child, Button)
+            Dim b = FindButton(child, text)
+            If b IsNot Nothing Then Return b
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>Answers the next message box with the given button, e.g. "Yes" or "OK".</summary>
+    Friend Function Answer(ByVal button As String) As String
+        Dim f = WaitFor("MessageBoxForm")
+        Dim text = Ui(Function() f.Text)
+        Click(f, button)
+        Return text
+    End Function
+End Module
