@@ -16,6 +16,9 @@ Friend Module User
     End Function
 
     Private Sub StartProgram()
+        ' The program finds RepLite.sqlite in its own folder; each run starts on the shipped, empty one.
+        Dim dir = AppDomain.CurrentDomain.BaseDirectory
+        File.Copy(Path.Combine(dir, "empty", "RepLite.sqlite"), Path.Combine(dir, "RepLite.sqlite"), True)
         Dim ready As New ManualResetEvent(False)
         Dim t As New Thread(Sub()
                                 mPump = New Control()
@@ -100,5 +103,27 @@ Friend Module User
         Dim text = Ui(Function() f.Text)
         Click(f, button)
         Return text
+    End Function
+
+    ''' <summary>Clicks a menu item or control of a window by its field name, e.g. "mnuAdd"; returns at once.</summary>
+    Friend Sub Menu(ByVal f As Form, ByVal name As String)
+        Dim item = CallByName(f, name, CallType.Get)
+        Start(Sub() item.PerformClick())
+    End Sub
+
+    ''' <summary>Sets the text of a control of a window by its field name.</summary>
+    Friend Sub Type(ByVal f As Form, ByVal name As String, ByVal text As String)
+        Ui(Sub() CType(CallByName(f, name, CallType.Get), Control).Text = text)
+    End Sub
+
+    ''' <summary>Clicks the node with the given key (e.g. "Med3") in a tree and selects it.</summary>
+    Friend Function SelectNode(ByVal tv As TreeView, ByVal key As String, Optional ByVal button As MouseButtons = MouseButtons.Left) As TreeNode
+        Return Ui(Function()
+                      Dim n = tv.Nodes.Find(key, True)(0)
+                      n.EnsureVisible()
+                      tv.SelectedNode = n
+                      GetType(TreeView).GetMethod("OnNodeMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tv, New Object() {New TreeNodeMouseClickEventArgs(n, button, 1, n.Bounds.X + 2, n.Bounds.Y + 2)})
+                      Return n
+                  End Function)
     End Function
 End Module
