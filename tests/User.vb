@@ -8,6 +8,8 @@ Imports System.Threading
 Friend Module User
     Private mPump As Control
     Private mMain As frmMain
+    ''' <summary>The windows answered while the program started, in order.</summary>
+    Friend StartDialogs As New List(Of String)
 
     ''' <summary>The main window of the running program, started on first use.</summary>
     Friend Function Main() As frmMain
@@ -19,6 +21,8 @@ Friend Module User
         ' The program finds RepLite.sqlite in its own folder; each run starts on the shipped, empty one.
         Dim dir = AppDomain.CurrentDomain.BaseDirectory
         File.Copy(Path.Combine(dir, "empty", "RepLite.sqlite"), Path.Combine(dir, "RepLite.sqlite"), True)
+        ' As on a first start, the licence is not accepted yet: the user reads and accepts it below.
+        SaveSetting("nordevel", "License", "accepted", "No")
         Dim ready As New ManualResetEvent(False)
         Dim t As New Thread(Sub()
                                 mPump = New Control()
@@ -34,12 +38,15 @@ Friend Module User
         ' The first start shows the info and licence dialogs; the user reads and accepts them.
         Dim deadline = Now.AddSeconds(60)
         Do
-            Dim f = Ui(Function() OpenForm("frmInfo"))
-            If f IsNot Nothing Then Click(f, "OK")
-            f = Ui(Function() OpenForm("frmLicense"))
-            If f IsNot Nothing Then Click(f, "Annehmen / Accept")
-            f = Ui(Function() OpenForm("MessageBoxForm"))
-            If f IsNot Nothing Then Click(f, "OK")
+            For Each reply In {"frmInfo/OK", "frmLicense/Annehmen / Accept", "MessageBoxForm/OK"}
+                Dim parts = reply.Split("/"c)
+                Dim f = Ui(Function() OpenForm(parts(0)))
+                If f IsNot Nothing Then
+                    StartDialogs.Add(parts(0))
+                    Click(f, reply.Substring(parts(0).Length + 1))
+                    Thread.Sleep(300)
+                End If
+            Next
             Dim m = Ui(Function() CType(OpenForm("frmMain"), frmMain))
             If m IsNot Nothing AndAlso Ui(Function() m.tvMed.Nodes.Count > 0 AndAlso m.tvMed.Nodes(0).Name = "Root") Then
                 mMain = m
