@@ -35,7 +35,7 @@ Public Class ImportTests
         Using db = User.Ui(Function() ReadBack(m))
             Dim rowBoth = MedRow(db, both)
             Assert.Equal("alt" & "Text " & both, rowBoth.Beschreibung)
-            Assert.Equal({"LS " & both}, rowBoth.GetLeitsymptomeOfMedikamentRows().Select(Function(r) r.LeitsymptomeRow.Name))
+            Assert.Equal({"LS " & both, "Old " & both}, rowBoth.GetLeitsymptomeOfMedikamentRows().Select(Function(r) r.LeitsymptomeRow.Name).OrderBy(Function(x) x.Length))
             Dim rowNew = MedRow(db, neu)
             Assert.Equal({"LS " & neu}, rowNew.GetLeitsymptomeOfMedikamentRows().Select(Function(r) r.LeitsymptomeRow.Name))
             Dim sympt = rowNew.GetSymptomeOFMedikamentRows().Single().SymptomeRow
@@ -95,11 +95,11 @@ Public Class ImportTests
             Assert.NotEqual(oldRepId, rowRep.ID)
             Assert.Equal("Text " & rep, rowRep.Beschreibung)
             Assert.Equal({"LS " & rep}, rowRep.GetLeitsymptomeOfMedikamentRows().Select(Function(r) r.LeitsymptomeRow.Name))
-            Assert.Equal("alt", MedRow(db, ren).Beschreibung)
+            Assert.Equal("Old " & ren, MedRow(db, ren).GetLeitsymptomeOfMedikamentRows().Single().LeitsymptomeRow.Name)
             Assert.Equal({"LS " & ren}, MedRow(db, ren & "x").GetLeitsymptomeOfMedikamentRows().Select(Function(r) r.LeitsymptomeRow.Name))
             For Each name In {skip1, skip2}
                 Assert.Equal("alt", MedRow(db, name).Beschreibung)
-                Assert.Empty(MedRow(db, name).GetLeitsymptomeOfMedikamentRows())
+                Assert.Equal("Old " & name, MedRow(db, name).GetLeitsymptomeOfMedikamentRows().Single().LeitsymptomeRow.Name)
             Next
             Assert.Empty(db.Medikamente.Select("Name = '" & no & "'"))
         End Using
@@ -138,14 +138,17 @@ Public Class ImportTests
         End Using
     End Sub
 
-    ''' <summary>Puts a remedy into the open database and saves it, as an earlier session left it.</summary>
+    ''' <summary>Puts a remedy with the leading symptom "Old name" into the open database and
+    ''' saves it, as an earlier session left it.</summary>
     Private Shared Sub AddRemedy(ByVal m As frmMain, ByVal name As String, ByVal text As String)
         User.Ui(Sub()
                     Dim db = m._clsdbRep
                     db.SaveChanges(True, False)
                     Dim newId = db.getMaxMedID(Nothing) + 1
-                    db.Medikamente.AddMedikamenteRow(newId, name, False, False, False, False, 6, 30, text)
+                    Dim med = db.Medikamente.AddMedikamenteRow(newId, name, False, False, False, False, 6, 30, text)
                     db.MedID = newId
+                    Dim ls = db.Leitsymptome.AddLeitsymptomeRow(db.getMaxLSID(Nothing) + 1, "Old " & name)
+                    db.LeitsymptomeOfMedikament.AddLeitsymptomeOfMedikamentRow(db.getMaxLSOMID(Nothing) + 1, med, ls)
                     db.SaveChanges(True, False)
                 End Sub)
     End Sub
