@@ -50,9 +50,11 @@ Partial Friend Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Rebuilds the whole tree from the database and keeps the selected node in view.
+    ''' Rebuilds the favourites menu and the whole tree from the database and keeps the selected
+    ''' node in view.
     ''' </summary>
     Friend Sub RefreshTreeView()
+        InitFav()
         initTreeviewT(tvMed, True, "", "", "NAME ASC", False, False, False)
     End Sub
 

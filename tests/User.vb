@@ -114,14 +114,19 @@ Friend Module User
 
     ''' <summary>Clicks a menu item or control of a window by its field name, e.g. "mnuAdd"; returns at once.</summary>
     Friend Sub Menu(ByVal f As Form, ByVal name As String)
-        Dim item = CallByName(f, name, CallType.Get)
+        Dim item = Member(f, name)
         Start(Sub() item.PerformClick())
     End Sub
 
     ''' <summary>Sets the text of a control of a window by its field name.</summary>
     Friend Sub Type(ByVal f As Form, ByVal name As String, ByVal text As String)
-        Ui(Sub() CType(CallByName(f, name, CallType.Get), Control).Text = text)
+        Ui(Sub() CType(Member(f, name), Control).Text = text)
     End Sub
+
+    ''' <summary>A control or menu item of a window by its field name (WithEvents fields are properties).</summary>
+    Private Function Member(ByVal f As Form, ByVal name As String) As Object
+        Return f.GetType().GetProperty(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).GetValue(f, Nothing)
+    End Function
 
     ''' <summary>Clicks the node with the given key (e.g. "Med3") in a tree and selects it.</summary>
     Friend Function SelectNode(ByVal tv As TreeView, ByVal key As String, Optional ByVal button As MouseButtons = MouseButtons.Left) As TreeNode
