@@ -793,11 +793,11 @@ ErrorHandler:
                     ' normalized symptom text.
                     m = .Parent.ImageIndex
                     Select Case m
-                        Case 2 'Leitsymptom
+                        Case 6 'Leitsymptom
                             MedNode = FindVglLSNode(CType(.Tag, dsRep.MedikamenteRow).ID, .Parent.Text)
 
 
-                        Case 4 'Symptom
+                        Case 5 'Symptom
                             Try
                                 ' The body part comes from the grandparent's Tag. Any failure in
                                 ' this branch is swallowed, and the click then simply does not
