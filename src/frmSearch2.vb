@@ -133,7 +133,7 @@ Friend Class frmSearch2
 		query = query & txtQuerySympt.Text
 		If query <> "" Then
 			query = "Select * from Medikamente where " & query
-			frmEdit.Edit(query)
+			query = frmEdit.Edit(query)
             ' If the query is empty after editing, nothing is loaded.
             If query <> "" Then
                 _frmMain.InitTreeBySQL(query, False, False, False)
