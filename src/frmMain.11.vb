@@ -12,6 +12,7 @@ Partial Friend Class frmMain
     Private Sub InitClasses()
         colMenus = New clscolMenus(mnuMain)
         _frmSymptome._clsdbRep = _clsdbRep
+        _frmSymptome.Connection = mCon
         _frmSymptome.lfrmMain = Me
         _frmSymptome.lfrmSRLSS = _frmSRLSS
         _frmSymptome.lfrmSearch = _frmSearch
