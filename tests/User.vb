@@ -138,4 +138,12 @@ Friend Module User
                       Return n
                   End Function)
     End Function
+
+    ''' <summary>Answers the next input box (Mono shows it as a plain Form) with OK after typing the
+    ''' given text, or with Cancel when text is Nothing.</summary>
+    Friend Sub AnswerInput(ByVal text As String)
+        Dim f = WaitFor("Form")
+        If text IsNot Nothing Then Ui(Sub() f.Controls.OfType(Of TextBox)().First().Text = text)
+        Click(f, If(text Is Nothing, "Cancel", "OK"))
+    End Sub
 End Module
