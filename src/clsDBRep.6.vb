@@ -40,6 +40,14 @@ Partial Public Class clsDBRep
 
 #End Region 'Variables
 
+    ''' <summary>
+    ''' Outside the fills a remedy added or renamed must have a name. An empty one is refused with
+    ''' a ConstraintException, as a double one is, which the callers show.
+    ''' </summary>
+    Private Sub dtMedikamente_MedikamenteRowChanging(ByVal sender As Object, ByVal e As MedikamenteRowChangeEvent) Handles dtMedikamente.MedikamenteRowChanging
+        If Not _Initializing AndAlso (e.Action = DataRowAction.Add Or e.Action = DataRowAction.Change) AndAlso (e.Row.IsNameNull OrElse e.Row.Name.Trim = "") Then Throw New ConstraintException(GetLang("MedNameEmpty", "Das Medikament braucht einen Namen!", "general"))
+    End Sub
+
 #Region "DataSet"
 
 #Region "Fill Data"

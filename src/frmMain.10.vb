@@ -227,6 +227,7 @@ Partial Friend Class frmMain
 
         Dim lMedRow As dsRep.MedikamenteRow
         lMedRow = _frmAddMed.AddMedikament()
+        Me.Enabled = True ' frmAddMed ends by hiding itself, which leaves the window disabled under Mono
         If Not lMedRow Is Nothing Then
             addNewMedNode(lMedRow, Nothing, Nothing)
         End If
@@ -422,10 +423,10 @@ Partial Friend Class frmMain
 
                 'Fenstermenü fertigstellen!
                 lmnuItem = mnuInstances.DropDownItems.Add _
-                                          ("Fenster " & lMainForm.Number, _
+                                          (GetLang("Window", "Fenster ", "general") & lMainForm.Number, _
                                             Nothing, _
                                             AddressOf MnuWindows_Click)
-                lmnuItem.Name = GetLang("Window", "Fenster ", "general") & lMainForm.Number
+                lmnuItem.Name = "Fenster " & lMainForm.Number
                 ' Tag holds the form so that MnuWindows_Click can bring it to the front.
                 lmnuItem.Tag = lMainForm
             End If
@@ -467,6 +468,8 @@ Partial Friend Class frmMain
         ' The loop ends only if closing a form removes it from FrmsMain.
         Do While FrmsMain.Count > 0
             FrmsMain.Item(0).Close()
+            ' A window whose save question was cancelled stays open, and so do the others.
+            If FrmsMain.Count > 0 AndAlso FrmsMain.Item(0).CloseCanceled Then Exit Do
         Loop
     End Sub
     Public Sub RemoveMNUWindow(ByVal Number As Int32)

@@ -165,6 +165,9 @@ Partial Friend Class frmMain
             Case Else
                 Err.Raise(ErrfrmMain_mnuAdd_ClickElse, "frmMain.mnuAdd_Click", GetLang("AddNotPossible", "Hier kann nichts hinzugefügt werden!", "general"))
         End Select
+        ' The dialogs end by hiding themselves; Mono enables the window again only when a dialog
+        ' closes, so it is enabled here as initTreeviewT does.
+        Me.Enabled = True
         Exit Sub
 ErrHandler:
         Dim stErr As String = "Status: " & gStatus & vbCrLf & "Fehler in frmMain.mnuAdd_Click" & vbCrLf & MakeErrText(Err)

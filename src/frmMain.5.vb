@@ -113,6 +113,7 @@ Partial Friend Class frmMain
                         ' duplicate link and its node instead of keeping two links.
                         LSOMrow.LeitsymptomID = ls_new_row.ID
                         If node IsNot Nothing Then
+                            node.Name = "Med" & LSOMrow.MedikamentID & "LS" & ls_new_row.ID & "LSOMID" & LSOMrow.ID
                             node.Tag = ls_new_row
                         End If
 

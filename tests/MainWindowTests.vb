@@ -1,0 +1,391 @@
+Imports System.IO
+Imports System.Threading
+
+''' <summary>
+''' The main window's jobs as a user works them: Datei (new window, open, test data, empty, save,
+''' page preview, close), Bearbeiten (add, delete, rename, refresh, properties) and drag and drop.
+''' </summary>
+Public Class MainWindowTests
+
+#Region "Helpers"
+    Private Shared Function Unique() As String
+        Return Guid.NewGuid().ToString("N").Substring(0, 8)
+    End Function
+
+    ''' <summary>Clicks a menu item of a window; returns at once.</summary>
+    Private Shared Sub Click(ByVal item As ToolStripItem)
+        User.Start(Sub() item.PerformClick())
+        Thread.Sleep(100)
+    End Sub
+
+    Private Shared Sub Raise(ByVal c As Control, ByVal method As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, New Object() {e})
+    End Sub
+
+    ''' <summary>Presses the mouse on a node (which sets the menus) and clicks it.</summary>
+    Private Shared Function Pick(ByVal tv As TreeView, ByVal key As String, Optional ByVal button As MouseButtons = MouseButtons.Left) As TreeNode
+        User.Ui(Sub()
+                    Dim n = tv.Nodes.Find(key, True)(0)
+                    n.EnsureVisible()
+                    Raise(tv, "OnMouseDown", New MouseEventArgs(button, 1, n.Bounds.X + 2, n.Bounds.Y + 2, 0))
+                End Sub)
+        Return User.SelectNode(tv, key, button)
+    End Function
+
+    ''' <summary>Waits until the condition holds on the program's thread.</summary>
+    Private Shared Sub WaitUntil(ByVal f As Func(Of Boolean), Optional ByVal seconds As Integer = 20)
+        Dim deadline = Now.AddSeconds(seconds)
+        Do Until User.Ui(f)
+            If Now > deadline Then Throw New TimeoutException("Condition not met.")
+            Thread.Sleep(100)
+        Loop
+    End Sub
+
+    ''' <summary>Types a path into the open file dialog and opens it.</summary>
+    Private Shared Sub ChooseFile(ByVal path As String)
+        Dim d = User.WaitFor("DialogForm")
+        User.Ui(Sub()
+                    For Each c As Control In d.Controls
+                        If TypeOf c Is ComboBox AndAlso Not c.Text.Contains("*") AndAlso c.GetType() Is GetType(ComboBox) Then c.Text = path
+                    Next
+                End Sub)
+        User.Click(d, "Open")
+    End Sub
+
+    ''' <summary>A fresh copy of the shipped empty database.</summary>
+    Private Shared Function NewDatabase() As String
+        Dim p = Path.Combine(Path.GetTempPath(), "mainA_" & Unique() & ".sqlite")
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "empty", "RepLite.sqlite"), p)
+        Return p
+    End Function
+
+    ''' <summary>Reads a database file back as the program opens one.</summary>
+    Private Shared Function Reread(ByVal fileName As String) As clsDBRep
+        Return User.Ui(Function()
+                           Dim db As New clsDBRep
+                           db.OpenDatabase(fileName, Path.GetDirectoryName(fileName))
+                           db.FillDSREPT()
+                           Return db
+                       End Function)
+    End Function
+
+    ''' <summary>
+    ''' Adds a remedy with the given leading symptoms and symptoms ("body part|text", an empty body
+    ''' part for none) to the window's database, refreshes the tree and returns the remedy's ID.
+    ''' </summary>
+    Private Shared Function MakeRemedy(ByVal m As frmMain, ByVal name As String, ByVal leading As String(), ByVal symptoms As String()) As Integer
+        Return User.Ui(Function()
+                           Dim db = m.lclsDBRep
+                           Dim med = db.Medikamente.AddMedikamenteRow(db.getMaxMedID() + 1, name, False, False, False, False, 0, 0, "")
+                           For Each l In leading
+                               db.InsertLeitsymptomIntoLSOM(db.AddLeitsymptom(l), med)
+                           Next
+                           For Each s In symptoms
+                               Dim parts = s.Split("|"c)
+                               Dim kt = If(parts(0) = "", Nothing, db.InsertKT(parts(0)))
+                               db.insertSymptomIntoSofMed(db.AddSymptomeRow(parts(1), kt), med)
+                           Next
+                           m.RefreshTreeView()
+                           Return med.ID
+                       End Function)
+    End Function
+
+    Private Shared Function NodeExists(ByVal m As frmMain, ByVal key As String) As Boolean
+        Return User.Ui(Function() m.tvMed.Nodes.Find(key, True).Length = 1)
+    End Function
+
+    Private Shared Function SymptomKey(ByVal m As frmMain, ByVal medID As Integer, ByVal text As String) As String
+        Return User.Ui(Function()
+                           Dim som = m.lclsDBRep.Medikamente.FindByID(medID).GetSymptomeOFMedikamentRows().Single(Function(r) r.SymptomeRow.Text = text)
+                           Return "Med" & medID & "Sympt" & som.SymptomID & "SOM" & som.ID
+                       End Function)
+    End Function
+
+    Private Shared Function LSKey(ByVal m As frmMain, ByVal medID As Integer, ByVal name As String) As String
+        Return User.Ui(Function()
+                           Dim lsom = m.lclsDBRep.Medikamente.FindByID(medID).GetLeitsymptomeOfMedikamentRows().Single(Function(r) r.LeitsymptomeRow.Name = name)
+                           Return "Med" & medID & "LS" & lsom.LeitsymptomID & "LSOMID" & lsom.ID
+                       End Function)
+    End Function
+
+    ''' <summary>Drags a node of one tree over a node of another (or the same) tree and drops it there.</summary>
+    Private Shared Function DragOnto(ByVal source As TreeNode, ByVal target As TreeView, ByVal targetKey As String) As DragDropEffects
+        Dim e = User.Ui(Function()
+                            Dim t = target.Nodes.Find(targetKey, True)(0)
+                            t.EnsureVisible()
+                            Dim p = target.PointToScreen(New Drawing.Point(t.Bounds.X + 2, t.Bounds.Y + t.Bounds.Height \ 2))
+                            Dim args As New DragEventArgs(New DataObject(source), 0, p.X, p.Y, DragDropEffects.Copy Or DragDropEffects.Move, DragDropEffects.None)
+                            Raise(target, "OnDragOver", args)
+                            Return args
+                        End Function)
+        User.Start(Sub() Raise(target, "OnDragDrop", e))
+        Return e.Effect
+    End Function
+
+    ''' <summary>Datei › Neues Fenster on a database file; returns the new window.</summary>
+    Private Shared Function OpenWindow(ByVal m As frmMain, ByVal fileName As String) As frmMain
+        Dim before = User.Ui(Function() Application.OpenForms.OfType(Of frmMain)().ToList())
+        Click(m.mnuOpenNewWindow)
+        ChooseFile(fileName)
+        ' The new window says so when its database has no remedies, and warns about the 32-bit
+        ' system as the first window does.
+        Dim deadline = Now.AddSeconds(20)
+        Do Until User.Ui(Function() m.mnuInstances.DropDownItems.Cast(Of ToolStripItem)().Any(Function(i) TypeOf i.Tag Is frmMain AndAlso Not before.Contains(CType(i.Tag, frmMain))))
+            If Now > deadline Then Throw New TimeoutException("The new window did not open.")
+            If User.Ui(Function() Application.OpenForms.OfType(Of Form)().Any(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm")) Then User.Answer("OK")
+            Thread.Sleep(100)
+        Loop
+        Return User.Ui(Function() Application.OpenForms.OfType(Of frmMain)().Single(Function(f) Not before.Contains(f)))
+    End Function
+
+    Private Shared Function WindowItems(ByVal m As frmMain) As String()
+        Return User.Ui(Function() m.mnuInstances.DropDownItems.Cast(Of ToolStripItem)().Where(Function(i) TypeOf i.Tag Is frmMain).Select(Function(i) i.Text).ToArray())
+    End Function
+#End Region
+
+    <Fact>
+    Public Sub AddLeadingSymptomAndSymptomToARemedyAndSave()
+        Dim m = User.Main()
+        Dim u = Unique()
+        Dim medID = MakeRemedy(m, "Add" & u, New String() {}, New String() {})
+        ' F5 on the leading-symptom folder adds a leading symptom through frmAddLS.
+        Pick(m.tvMed, "LeitsymptomeMed" & medID)
+        User.Start(Sub() Raise(m.tvMed, "OnKeyDown", New KeyEventArgs(Keys.F5)))
+        Dim f = User.WaitFor("frmAddLS")
+        User.Ui(Sub() CType(f, frmAddLS).lstLs.Text = "LS" & u)
+        User.Click(f, "OK")
+        WaitUntil(Function() m.tvMed.Nodes.Find("LeitsymptomeMed" & medID, True)(0).Nodes.Cast(Of TreeNode).Any(Function(n) n.Text = "LS" & u))
+        ' Bearbeiten › Hinzufügen on the symptom folder adds a symptom through frmAddSympt.
+        Pick(m.tvMed, "SymptomeMed" & medID)
+        Assert.True(User.Ui(Function() m.mnuAdd.Enabled))
+        Click(m.mnuAdd)
+        Dim s = User.WaitFor("frmAddSympt")
+        User.Ui(Sub()
+                    CType(s, frmAddSympt).cbKoerperTeile.Text = "KT" & u
+                    CType(s, frmAddSympt).lstSymptome.Text = "S" & u
+                End Sub)
+        User.Click(s, "OK")
+        WaitUntil(Function() m.tvMed.Nodes.Find("SymptomeMed" & medID, True)(0).Nodes.Cast(Of TreeNode).Any(Function(n) n.Text = "KT" & u AndAlso n.Nodes.Count = 1 AndAlso n.Nodes(0).Text = "S" & u))
+        ' The context menu's hinzufügen on that body part adds a second symptom to it.
+        Pick(m.tvMed, SymptomKey(m, medID, "S" & u), MouseButtons.Right)
+        Click(m.mnuC_add)
+        s = User.WaitFor("frmAddSympt")
+        User.Ui(Sub()
+                    CType(s, frmAddSympt).cbKoerperTeile.Text = "KT" & u
+                    CType(s, frmAddSympt).lstSymptome.Text = "T" & u
+                End Sub)
+        User.Click(s, "OK")
+        WaitUntil(Function() m.tvMed.Nodes.Find(SymptomKey(m, medID, "S" & u), True)(0).Parent.Nodes.Count = 2)
+        Assert.True(User.Ui(Function() m.Enabled))
+        ' Datei › Datenbank speichern, then the file read back as at a restart.
+        Click(m.mnuSaveDB)
+        WaitUntil(Function() Not m.lclsDBRep.HasChanges())
+        Dim db = Reread(m.lclsDBRep.FileName)
+        Dim med = CType(db.Medikamente.Select("Name = 'Add" & u & "'")(0), dsRep.MedikamenteRow)
+        Assert.Equal("LS" & u, med.GetLeitsymptomeOfMedikamentRows().Single().LeitsymptomeRow.Name)
+        Assert.Equal({"S" & u, "T" & u}, med.GetSymptomeOFMedikamentRows().Select(Function(r) r.SymptomeRow.Text).OrderBy(Function(t) t).ToArray())
+        Assert.True(med.GetSymptomeOFMedikamentRows().All(Function(r) r.SymptomeRow.KoerperTeileRow.Name = "KT" & u))
+        User.Ui(Sub() db.Dispose())
+    End Sub
+
+    ''' <summary>Answers the question "… wirklich löschen?" with Yes after a delete click.</summary>
+    Private Shared Sub Delete(ByVal m As frmMain, ByVal key As String, Optional ByVal context As Boolean = False)
+        Pick(m.tvMed, key, If(context, MouseButtons.Right, MouseButtons.Left))
+        Click(If(context, CType(m.mnuC_Delete, ToolStripItem), m.mnuDelete))
+        User.Answer("Yes")
+        Thread.Sleep(200)
+    End Sub
+
+    <Fact>
+    Public Sub DeleteEachKindOfNodeButNotTheRoot()
+        Dim m = User.Main()
+        Dim u = Unique()
+        Dim a = MakeRemedy(m, "DelA" & u, {"L1" & u, "L2" & u}, {"K" & u & "|S1" & u, "K" & u & "|S2" & u, "|S3" & u})
+        Dim b = MakeRemedy(m, "DelB" & u, {"L1" & u}, {"K" & u & "|S1" & u})
+        Delete(m, LSKey(m, a, "L1" & u))
+        Assert.False(NodeExists(m, LSKey(m, b, "L1" & u).Replace("Med" & b, "Med" & a)))
+        Delete(m, SymptomKey(m, a, "S1" & u), True)
+        Delete(m, User.Ui(Function() m.tvMed.Nodes.Find(SymptomKey(m, a, "S2" & u), True)(0).Parent.Name))
+        Delete(m, "LeitsymptomeMed" & a)
+        Delete(m, "undefMed" & a, True)
+        Assert.Equal(0, User.Ui(Function() m.tvMed.Nodes.Find("LeitsymptomeMed" & a, True)(0).Nodes.Count + m.tvMed.Nodes.Find("SymptomeMed" & a, True)(0).Nodes.Count))
+        Delete(m, "Med" & b)
+        Assert.False(NodeExists(m, "Med" & b))
+        ' The database root offers no Löschen.
+        Pick(m.tvMed, "Root", MouseButtons.Right)
+        Assert.False(User.Ui(Function() m.mnuDelete.Enabled OrElse m.mnuC_Delete.Enabled))
+        Click(m.mnuSaveDB)
+        WaitUntil(Function() Not m.lclsDBRep.HasChanges())
+        Dim db = Reread(m.lclsDBRep.FileName)
+        Dim med = CType(db.Medikamente.Select("Name = 'DelA" & u & "'")(0), dsRep.MedikamenteRow)
+        Assert.Empty(med.GetLeitsymptomeOfMedikamentRows())
+        Assert.Empty(med.GetSymptomeOFMedikamentRows())
+        Assert.Empty(db.Medikamente.Select("Name = 'DelB" & u & "'"))
+        User.Ui(Sub() db.Dispose())
+    End Sub
+
+    ''' <summary>Bearbeiten › umbenennen on a node, types the new label and ends the edit.</summary>
+    Private Shared Sub Rename(ByVal m As frmMain, ByVal key As String, ByVal text As String)
+        Dim n = Pick(m.tvMed, key)
+        Click(m.mnuRename)
+        WaitUntil(Function() m.tvMed.Controls.OfType(Of TextBox)().Any(Function(t) t.Visible))
+        User.Ui(Sub() m.tvMed.Controls.OfType(Of TextBox)().First(Function(t) t.Visible).Text = text)
+        User.Start(Sub() n.EndEdit(False))
+        Thread.Sleep(300)
+    End Sub
+
+    <Fact>
+    Public Sub RenameASymptomToAnotherMergesThem()
+        Dim m = User.Main()
+        Dim u = Unique()
+        Dim a = MakeRemedy(m, "RenA" & u, {}, {"K" & u & "|X1" & u})
+        Dim b = MakeRemedy(m, "RenB" & u, {}, {"K" & u & "|X2" & u})
+        Rename(m, SymptomKey(m, b, "X2" & u), "X1" & u)
+        ' One symptom X1 is left, linked to both remedies, and B's node shows it.
+        WaitUntil(Function() m.lclsDBRep.Symptome.Select("Text = 'X2" & u & "'").Length = 0)
+        Dim x1 = User.Ui(Function() CType(m.lclsDBRep.Symptome.Select("Text = 'X1" & u & "'").Single(), dsRep.SymptomeRow))
+        Assert.Equal(2, User.Ui(Function() x1.GetSymptomeOFMedikamentRows().Length))
+        Dim node = User.Ui(Function() m.tvMed.Nodes.Find(SymptomKey(m, b, "X1" & u), True).Single())
+        Assert.Same(x1, User.Ui(Function() node.Tag))
+        Assert.Equal("X1" & u, User.Ui(Function() node.Text))
+    End Sub
+
+    <Fact>
+    Public Sub RenameMergesLeadingSymptomsAndBodyPartsAndRefusesADoubleRemedy()
+        Dim m = User.Main()
+        Dim u = Unique()
+        Dim a = MakeRemedy(m, "RnA" & u, {"P1" & u}, {"K1" & u & "|Y" & u})
+        Dim b = MakeRemedy(m, "RnB" & u, {"P2" & u}, {"K2" & u & "|Y" & u})
+        ' A leading symptom renamed to another's name becomes that one.
+        Rename(m, LSKey(m, b, "P2" & u), "P1" & u)
+        WaitUntil(Function() m.lclsDBRep.Leitsymptome.Select("Name = 'P2" & u & "'").Length = 0)
+        Assert.True(NodeExists(m, LSKey(m, b, "P1" & u)))
+        ' A body part renamed to another's name takes its symptoms; the same text joins that
+        ' symptom.
+        Dim k2 = User.Ui(Function() m.tvMed.Nodes.Find(SymptomKey(m, b, "Y" & u), True)(0).Parent.Name)
+        Rename(m, k2, "K1" & u)
+        WaitUntil(Function() m.lclsDBRep.KoerperTeile.Select("Name = 'K2" & u & "'").Length = 0)
+        Dim y = User.Ui(Function() CType(m.lclsDBRep.Symptome.Select("Text = 'Y" & u & "'").Single(), dsRep.SymptomeRow))
+        Assert.Equal("K1" & u, User.Ui(Function() y.KoerperTeileRow.Name))
+        Assert.Equal("Med" & b & "KT" & User.Ui(Function() y.KoerperTeilID), User.Ui(Function() m.tvMed.Nodes.Find(SymptomKey(m, b, "Y" & u), True).Single().Parent.Name))
+        ' A remedy can't take another remedy's name, nor an empty one.
+        Rename(m, "Med" & b, "RnA" & u)
+        User.Answer("OK")
+        Rename(m, "Med" & b, "")
+        User.Answer("OK")
+        Assert.Equal("RnB" & u, User.Ui(Function() m.lclsDBRep.Medikamente.FindByID(b).Name))
+        Assert.Equal("RnB" & u, User.Ui(Function() m.tvMed.Nodes.Find("Med" & b, True)(0).Text))
+    End Sub
+
+    <Fact>
+    Public Sub AddARemedyEditItsPropertiesAndRefresh()
+        Dim m = User.Main()
+        Dim u = Unique()
+        Dim a = MakeRemedy(m, "Prop" & u, {}, {})
+        ' Medikament hinzufügen (on a remedy node) opens frmAddMed; the new remedy joins the tree.
+        Pick(m.tvMed, "Med" & a)
+        Click(m.mnuAddMed)
+        Dim f = User.WaitFor("frmAddMed")
+        User.Type(f, "txtMedName", "New" & u)
+        User.Click(f, "OK")
+        WaitUntil(Function() m.lclsDBRep.Medikamente.Select("Name = 'New" & u & "'").Length = 1)
+        Dim id = User.Ui(Function() CType(m.lclsDBRep.Medikamente.Select("Name = 'New" & u & "'")(0), dsRep.MedikamenteRow).ID)
+        Assert.Equal("New" & u, User.Ui(Function() m.tvMed.Nodes.Find("Med" & id, True).Single().Text))
+        ' Eigenschaften edits it in frmAddMed.
+        Pick(m.tvMed, "Med" & id)
+        Click(m.mnuProp)
+        f = User.WaitFor("frmAddMed")
+        Assert.Equal("New" & u, User.Ui(Function() CType(f, frmAddMed).txtMedName.Text))
+        User.Type(f, "txtMedName", "Edited" & u)
+        User.Click(f, "OK")
+        WaitUntil(Function() m.tvMed.Nodes.Find("Med" & id, True).Single().Text = "Edited" & u)
+        ' A double-click on the remedy opens the same dialog.
+        Pick(m.tvMed, "Med" & id)
+        User.Start(Sub() Raise(m.tvMed, "OnDoubleClick", EventArgs.Empty))
+        f = User.WaitFor("frmAddMed")
+        User.Click(f, "Cancel")
+        WaitUntil(Function() Not f.Visible AndAlso m.Enabled)
+        ' aktualisieren on the root rebuilds the tree from the data.
+        User.Ui(Sub() m.lclsDBRep.Medikamente.AddMedikamenteRow(m.lclsDBRep.getMaxMedID() + 1, "Fresh" & u, False, False, False, False, 0, 0, ""))
+        Pick(m.tvMed, "Root")
+        Click(m.mnuRefresh)
+        WaitUntil(Function() m.tvMed.Nodes(0).Nodes.Cast(Of TreeNode).Any(Function(n) n.Text = "Fresh" & u))
+    End Sub
+
+    <Fact>
+    Public Sub DragASymptomToAnotherRemedy()
+        Dim m = User.Main()
+        Dim u = Unique()
+        Dim a = MakeRemedy(m, "DragA" & u, {}, {"K" & u & "|S1" & u})
+        Dim b = MakeRemedy(m, "DragB" & u, {}, {"K" & u & "|S2" & u})
+        Dim source = User.Ui(Function() m.tvMed.Nodes.Find(SymptomKey(m, a, "S1" & u), True)(0))
+        Dim target = User.Ui(Function() m.tvMed.Nodes.Find(SymptomKey(m, b, "S2" & u), True)(0).Parent.Name)
+        Assert.Equal(DragDropEffects.Move, DragOnto(source, m.tvMed, target))
+        User.Answer("Yes")
+        WaitUntil(Function() m.lclsDBRep.Medikamente.FindByID(b).GetSymptomeOFMedikamentRows().Length = 2)
+        Assert.Empty(User.Ui(Function() m.lclsDBRep.Medikamente.FindByID(a).GetSymptomeOFMedikamentRows()))
+        Assert.True(NodeExists(m, SymptomKey(m, b, "S1" & u)))
+        Assert.Equal(0, User.Ui(Function() m.tvMed.Nodes.Find("Med" & a & "Sympt", True).Length + m.tvMed.Nodes.Find("SymptomeMed" & a, True)(0).Nodes.Cast(Of TreeNode).Sum(Function(n) n.Nodes.Count)))
+    End Sub
+
+    <Fact>
+    Public Sub NewWindowOnASecondDatabaseThenCloseIt()
+        Dim m = User.Main()
+        Dim second = NewDatabase()
+        Dim w = OpenWindow(m, second)
+        Assert.Equal(second, User.Ui(Function() w.lclsDBRep.FileName))
+        Assert.Contains(second, User.Ui(Function() w.tvMed.Nodes(0).Text))
+        Dim item = User.Ui(Function() m.mnuInstances.DropDownItems.Cast(Of ToolStripItem)().Single(Function(i) i.Tag Is w))
+        Assert.StartsWith("Fenster ", User.Ui(Function() item.Text))
+        ' The same file is refused.
+        Click(m.mnuOpenNewWindow)
+        ChooseFile(second)
+        User.Answer("OK")
+        Assert.Equal(2, User.Ui(Function() Application.OpenForms.OfType(Of frmMain)().Count()))
+        ' Fenster › Instanzen › "Fenster N" and Parent anzeigen switch between them.
+        Click(item)
+        Click(w.mnuShowParent)
+        ' Datei › schliessen closes the new window and takes it off the Fenster menu.
+        Click(w.mnuCloseWindow)
+        WaitUntil(Function() w.IsDisposed OrElse Not w.Visible)
+        Assert.Empty(WindowItems(m))
+        ' Fenster › Alle schließen closes every other window.
+        Dim w1 = OpenWindow(m, NewDatabase())
+        Dim w2 = OpenWindow(m, NewDatabase())
+        Assert.Equal(2, WindowItems(m).Length)
+        Click(m.mnuCloseAllInstances)
+        WaitUntil(Function() Application.OpenForms.OfType(Of frmMain)().Count() = 1)
+        Assert.Empty(WindowItems(m))
+        Assert.True(User.Ui(Function() m.Visible AndAlso m.Enabled))
+    End Sub
+
+    <Fact>
+    Public Sub ClosingAWindowWithUnsavedChangesAsksToSave()
+        Dim m = User.Main()
+        Dim u = Unique()
+        Dim file = NewDatabase()
+        Dim w = OpenWindow(m, file)
+        MakeRemedy(w, "Unsaved" & u, {}, {})
+        ' Cancel keeps the window open, also under Fenster › Alle schließen.
+        Click(m.mnuCloseAllInstances)
+        User.Answer("Cancel")
+        Thread.Sleep(500)
+        Assert.False(User.Ui(Function() Application.OpenForms.OfType(Of Form)().Any(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm")))
+        Assert.True(User.Ui(Function() w.Visible AndAlso Not w.IsDisposed))
+        Assert.Single(WindowItems(m))
+        ' Yes saves the window's database and closes it.
+        Click(w.mnuCloseWindow)
+        User.Answer("Yes")
+        WaitUntil(Function() w.IsDisposed OrElse Not w.Visible)
+        Dim db = Reread(file)
+        Assert.Single(db.Medikamente.Select("Name = 'Unsaved" & u & "'"))
+        User.Ui(Sub() db.Dispose())
+        ' The first window asks too; Cancel keeps the program open.
+        MakeRemedy(m, "Keep" & u, {}, {})
+        User.Start(Sub() m.Close())
+        User.Answer("Cancel")
+        Thread.Sleep(300)
+        Assert.True(User.Ui(Function() m.Visible AndAlso Not m.IsDisposed))
+    End Sub
+
+End Class
