@@ -106,9 +106,9 @@ Friend Class frmAddLS
 		End If
         Aufrufe = Aufrufe + 1
 
-        ' The table is loaded on the first fill only, and its DefaultView is then reused on later
-        ' fills.
-        If mdtLS Is Nothing Then
+        ' The table is loaded on the first fill, and again after the database changed; its
+        ' DefaultView is reused on the other fills.
+        If mdtLS Is Nothing Or blnDatabaseChanged Then
             mdtLS = _clsdbRep.Leitsymptome
             mdvLS = mdtLS.DefaultView
         End If

@@ -596,10 +596,10 @@ ErrHandler:
     End Sub
 
     Private Sub LoaddsSymptomeKT()
-        ' Loading runs only once per form instance. The column and relation are checked first
-        ' because they are added to _clsdbRep's tables, and adding either a second time would
-        ' throw.
-        If blnLoaded Then
+        ' Loading runs once per database handed to the form. The column and relation are checked
+        ' first because they are added to _clsdbRep's tables, and adding either a second time
+        ' would throw.
+        If blnLoaded AndAlso dtSymptome Is _clsdbRep.Symptome Then
             Exit Sub
         End If
         dtKoerperTeile = _clsdbRep.KoerperTeile

@@ -119,9 +119,10 @@ gStatus = "frmMain.mnuFileOpenDatabase_Click Start"
                 ' still open.
                 _clsdbRep.SaveChanges(True, True, "", "")
                 OpenDatabase(cdlg1Open.FileName)
-                ' Open add forms are flagged so that they reload from the new database.
-                If FormLoaded("frmAddLS") Then _frmAddLS.blnDatabaseChanged = True
-                If FormLoaded("frmAddSympt") Then _frmAddSympt.blnDatabaseChanged = True
+                ' The add forms are flagged so that they reload from the new database. Under Mono a
+                ' hidden dialog is no longer among the open forms, so they are flagged either way.
+                _frmAddLS.blnDatabaseChanged = True
+                _frmAddSympt.blnDatabaseChanged = True
                 ' The symptom form must get the connection after OpenDatabase has run.
                 _frmSymptome.Connection = mCon
 

@@ -141,6 +141,27 @@ Public Class MainWindowTests
     Private Shared Function WindowItems(ByVal m As frmMain) As String()
         Return User.Ui(Function() m.mnuInstances.DropDownItems.Cast(Of ToolStripItem)().Where(Function(i) TypeOf i.Tag Is frmMain).Select(Function(i) i.Text).ToArray())
     End Function
+    ''' <summary>Datei › Datenbank öffnen on a file.</summary>
+    Private Shared Sub OpenDatabase(ByVal m As frmMain, ByVal fileName As String)
+        Click(m.mnuFileOpenDatabase)
+        ChooseFile(fileName)
+        Dim deadline = Now.AddSeconds(20)
+        Do Until User.Ui(Function() m.lclsDBRep.FileName = fileName AndAlso m.tvMed.Nodes.Count > 0 AndAlso m.tvMed.Nodes(0).Text.Contains(fileName))
+            If Now > deadline Then Throw New TimeoutException("The database did not open.")
+            If User.Ui(Function() Application.OpenForms.OfType(Of Form)().Any(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm")) Then User.Answer("OK")
+            Thread.Sleep(100)
+        Loop
+    End Sub
+
+    ''' <summary>Adds a leading symptom to a remedy with F5 on its leading-symptom folder.</summary>
+    Private Shared Sub AddLeadingSymptom(ByVal m As frmMain, ByVal medID As Integer, ByVal name As String)
+        Pick(m.tvMed, "LeitsymptomeMed" & medID)
+        User.Start(Sub() Raise(m.tvMed, "OnKeyDown", New KeyEventArgs(Keys.F5)))
+        Dim f = User.WaitFor("frmAddLS")
+        User.Ui(Sub() CType(f, frmAddLS).lstLs.Text = name)
+        User.Click(f, "OK")
+        WaitUntil(Function() m.tvMed.Nodes.Find("LeitsymptomeMed" & medID, True)(0).Nodes.Cast(Of TreeNode).Any(Function(n) n.Text = name))
+    End Sub
 #End Region
 
     <Fact>
@@ -388,4 +409,28 @@ Public Class MainWindowTests
         Assert.True(User.Ui(Function() m.Visible AndAlso Not m.IsDisposed))
     End Sub
 
+    <Fact>
+    Public Sub OpenAnotherDatabase()
+        Dim m = User.Main()
+        Dim u = Unique()
+        Dim first = User.Ui(Function() m.lclsDBRep.FileName)
+        Dim a = MakeRemedy(m, "First" & u, {}, {})
+        AddLeadingSymptom(m, a, "LS1" & u)
+        Dim second = NewDatabase()
+        Dim db = Reread(second)
+        User.Ui(Sub()
+                    db.Medikamente.AddMedikamenteRow(db.getMaxMedID() + 1, "Second" & u, False, False, False, False, 0, 0, "")
+                    db.SaveChanges(True, False)
+                    db.Dispose()
+                End Sub)
+        OpenDatabase(m, second)
+        Assert.Equal({"Second" & u}, User.Ui(Function() m.tvMed.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray()))
+        ' The add dialogs work on the database now open.
+        Dim b = User.Ui(Function() CType(m.lclsDBRep.Medikamente.Select("Name = 'Second" & u & "'")(0), dsRep.MedikamenteRow).ID)
+        AddLeadingSymptom(m, b, "LS2" & u)
+        Assert.Single(User.Ui(Function() m.lclsDBRep.Leitsymptome.Select("Name = 'LS2" & u & "'")))
+        ' Back to the first database: the changes there were kept.
+        OpenDatabase(m, first)
+        Assert.True(NodeExists(m, LSKey(m, a, "LS1" & u)))
+    End Sub
 End Class
