@@ -433,4 +433,35 @@ Public Class MainWindowTests
         OpenDatabase(m, first)
         Assert.True(NodeExists(m, LSKey(m, a, "LS1" & u)))
     End Sub
+    <Fact>
+    Public Sub TestDataThenEmptyTheDatabase()
+        Dim m = User.Main()
+        Dim file = NewDatabase()
+        Dim w = OpenWindow(m, file)
+        ' Datei › Test Daten with 3 remedies, one of them a favourite.
+        Click(w.mnuInsertTestData)
+        Dim f = User.WaitFor("Form")
+        User.Ui(Sub() f.Controls.OfType(Of TextBox)().Single().Text = "3")
+        User.Click(f, "OK")
+        WaitUntil(Function() w.tvMed.Nodes(0).Nodes.Count = 3)
+        Assert.Equal({"Med00001", "Med00002", "Med00003"}, User.Ui(Function() w.tvMed.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray()))
+        Assert.True(User.Ui(Function() w.lclsDBRep.Medikamente.Cast(Of dsRep.MedikamenteRow).All(Function(r) r.GetLeitsymptomeOfMedikamentRows().Length > 0 AndAlso r.GetSymptomeOFMedikamentRows().Length > 0)))
+        Pick(w.tvMed, User.Ui(Function() w.tvMed.Nodes(0).Nodes(0).Name))
+        Click(w.mnuFavAdd)
+        WaitUntil(Function() w.mnuFavorites.DropDownItems.Count = 4)
+        Click(w.mnuSaveDB)
+        WaitUntil(Function() Not w.lclsDBRep.HasChanges())
+        ' Datei › Datenbank leeren asks twice, then the tree and the file are empty.
+        Click(w.mnuDelDB)
+        User.Answer("Yes")
+        User.Answer("Yes")
+        User.Answer("OK") ' Keine Medikamente gefunden!
+        WaitUntil(Function() w.tvMed.Nodes.Count = 1 AndAlso w.tvMed.Nodes(0).Nodes.Count = 0)
+        Assert.Equal(3, User.Ui(Function() w.mnuFavorites.DropDownItems.Count)) ' the favourite went too
+        Dim db = Reread(file)
+        Assert.Equal(0, User.Ui(Function() db.Medikamente.Count + db.Leitsymptome.Count + db.Symptome.Count + db.KoerperTeile.Count + db.LeitsymptomeOfMedikament.Count + db.SymptomeOFMedikament.Count))
+        User.Ui(Sub() db.Dispose())
+        Click(w.mnuCloseWindow)
+        WaitUntil(Function() w.IsDisposed OrElse Not w.Visible)
+    End Sub
 End Class
