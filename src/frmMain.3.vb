@@ -180,6 +180,9 @@ ErrHandler:
         ' The number is appended after the localised title so that windows from different
         ' instances can be told apart.
         If _frmSymptome IsNot Nothing Then _frmSymptome.Text = GetLang("Text", "Symptome", "frmSymptome") & Number
+        ' The form is scaled to its font after the first Resize, which scales the tree past the
+        ' client area; it is fitted once more here.
+        frmMain_Resize(Me, EventArgs.Empty)
     End Sub
 
     Protected Friend Sub initialize()

@@ -464,4 +464,38 @@ Public Class MainWindowTests
         Click(w.mnuCloseWindow)
         WaitUntil(Function() w.IsDisposed OrElse Not w.Visible)
     End Sub
+    <Fact>
+    Public Sub TheTreeFillsTheWindowBelowTheMenu()
+        Dim m = User.Main()
+        Dim fits = Function() m.tvMed.Top = m.mnuMain.Bottom AndAlso m.tvMed.Width = m.ClientSize.Width AndAlso m.tvMed.Bottom = m.ClientSize.Height
+        Assert.True(User.Ui(fits))
+        Dim size = User.Ui(Function() m.Size)
+        User.Ui(Sub() m.Size = New Drawing.Size(size.Width + 50, size.Height + 40))
+        Assert.True(User.Ui(fits))
+        User.Ui(Sub() m.Size = size)
+    End Sub
+    <Fact>
+    Public Sub ThePrintedPageShowsTheTree()
+        Dim m = User.Main()
+        MakeRemedy(m, "Print" & Unique(), {}, {})
+        ' The page as the preview and the printer ask for it (Datei › Seitenansicht / Drucken).
+        Dim inked = User.Ui(Function()
+                                Dim before = m.tvMed.Bounds
+                                Using page As New Drawing.Bitmap(850, 1100), g = Drawing.Graphics.FromImage(page)
+                                    g.Clear(Drawing.Color.White)
+                                    Dim e As New Drawing.Printing.PrintPageEventArgs(g, New Drawing.Rectangle(50, 50, 750, 1000), New Drawing.Rectangle(0, 0, 850, 1100), New Drawing.Printing.PageSettings())
+                                    GetType(Drawing.Printing.PrintDocument).GetMethod("OnPrintPage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(m.PrintDocument1, New Object() {e})
+                                    Assert.False(e.HasMorePages)
+                                    Assert.Equal(before, m.tvMed.Bounds)
+                                    Dim n = 0
+                                    For y = 0 To 300 Step 2
+                                        For x = 0 To 400 Step 2
+                                            If page.GetPixel(x, y).ToArgb() <> Drawing.Color.White.ToArgb() Then n += 1
+                                        Next
+                                    Next
+                                    Return n
+                                End Using
+                            End Function)
+        Assert.True(inked > 100, "The tree was not drawn on the page: " & inked)
+    End Sub
 End Class
