@@ -162,20 +162,33 @@ Public Class MainWindowTests
         User.Click(f, "OK")
         WaitUntil(Function() m.tvMed.Nodes.Find("LeitsymptomeMed" & medID, True)(0).Nodes.Cast(Of TreeNode).Any(Function(n) n.Text = name))
     End Sub
+
+    ''' <summary>Bearbeiten › Löschen (or the context menu's löschen) on a node, answered Yes.</summary>
+    Private Shared Sub Delete(ByVal m As frmMain, ByVal key As String, Optional ByVal context As Boolean = False)
+        Pick(m.tvMed, key, If(context, MouseButtons.Right, MouseButtons.Left))
+        Click(If(context, CType(m.mnuC_Delete, ToolStripItem), m.mnuDelete))
+        User.Answer("Yes")
+        Thread.Sleep(200)
+    End Sub
+
+    ''' <summary>Bearbeiten › umbenennen on a node, types the new label and ends the edit.</summary>
+    Private Shared Sub Rename(ByVal m As frmMain, ByVal key As String, ByVal text As String)
+        Dim n = Pick(m.tvMed, key)
+        Click(m.mnuRename)
+        WaitUntil(Function() m.tvMed.Controls.OfType(Of TextBox)().Any(Function(t) t.Visible))
+        User.Ui(Sub() m.tvMed.Controls.OfType(Of TextBox)().First(Function(t) t.Visible).Text = text)
+        User.Start(Sub() n.EndEdit(False))
+        Thread.Sleep(300)
+    End Sub
 #End Region
 
     <Fact>
     Public Sub AddLeadingSymptomAndSymptomToARemedyAndSave()
         Dim m = User.Main()
         Dim u = Unique()
-        Dim medID = MakeRemedy(m, "Add" & u, New String() {}, New String() {})
+        Dim medID = MakeRemedy(m, "Add" & u, {}, {})
         ' F5 on the leading-symptom folder adds a leading symptom through frmAddLS.
-        Pick(m.tvMed, "LeitsymptomeMed" & medID)
-        User.Start(Sub() Raise(m.tvMed, "OnKeyDown", New KeyEventArgs(Keys.F5)))
-        Dim f = User.WaitFor("frmAddLS")
-        User.Ui(Sub() CType(f, frmAddLS).lstLs.Text = "LS" & u)
-        User.Click(f, "OK")
-        WaitUntil(Function() m.tvMed.Nodes.Find("LeitsymptomeMed" & medID, True)(0).Nodes.Cast(Of TreeNode).Any(Function(n) n.Text = "LS" & u))
+        AddLeadingSymptom(m, medID, "LS" & u)
         ' Bearbeiten › Hinzufügen on the symptom folder adds a symptom through frmAddSympt.
         Pick(m.tvMed, "SymptomeMed" & medID)
         Assert.True(User.Ui(Function() m.mnuAdd.Enabled))
@@ -187,7 +200,7 @@ Public Class MainWindowTests
                 End Sub)
         User.Click(s, "OK")
         WaitUntil(Function() m.tvMed.Nodes.Find("SymptomeMed" & medID, True)(0).Nodes.Cast(Of TreeNode).Any(Function(n) n.Text = "KT" & u AndAlso n.Nodes.Count = 1 AndAlso n.Nodes(0).Text = "S" & u))
-        ' The context menu's hinzufügen on that body part adds a second symptom to it.
+        ' The context menu's hinzufügen on that symptom adds a second one to its body part.
         Pick(m.tvMed, SymptomKey(m, medID, "S" & u), MouseButtons.Right)
         Click(m.mnuC_add)
         s = User.WaitFor("frmAddSympt")
@@ -209,14 +222,6 @@ Public Class MainWindowTests
         User.Ui(Sub() db.Dispose())
     End Sub
 
-    ''' <summary>Answers the question "… wirklich löschen?" with Yes after a delete click.</summary>
-    Private Shared Sub Delete(ByVal m As frmMain, ByVal key As String, Optional ByVal context As Boolean = False)
-        Pick(m.tvMed, key, If(context, MouseButtons.Right, MouseButtons.Left))
-        Click(If(context, CType(m.mnuC_Delete, ToolStripItem), m.mnuDelete))
-        User.Answer("Yes")
-        Thread.Sleep(200)
-    End Sub
-
     <Fact>
     Public Sub DeleteEachKindOfNodeButNotTheRoot()
         Dim m = User.Main()
@@ -224,7 +229,7 @@ Public Class MainWindowTests
         Dim a = MakeRemedy(m, "DelA" & u, {"L1" & u, "L2" & u}, {"K" & u & "|S1" & u, "K" & u & "|S2" & u, "|S3" & u})
         Dim b = MakeRemedy(m, "DelB" & u, {"L1" & u}, {"K" & u & "|S1" & u})
         Delete(m, LSKey(m, a, "L1" & u))
-        Assert.False(NodeExists(m, LSKey(m, b, "L1" & u).Replace("Med" & b, "Med" & a)))
+        Assert.False(User.Ui(Function() m.tvMed.Nodes.Find("LeitsymptomeMed" & a, True)(0).Nodes.Cast(Of TreeNode).Any(Function(n) n.Text = "L1" & u)))
         Delete(m, SymptomKey(m, a, "S1" & u), True)
         Delete(m, User.Ui(Function() m.tvMed.Nodes.Find(SymptomKey(m, a, "S2" & u), True)(0).Parent.Name))
         Delete(m, "LeitsymptomeMed" & a)
@@ -243,16 +248,6 @@ Public Class MainWindowTests
         Assert.Empty(med.GetSymptomeOFMedikamentRows())
         Assert.Empty(db.Medikamente.Select("Name = 'DelB" & u & "'"))
         User.Ui(Sub() db.Dispose())
-    End Sub
-
-    ''' <summary>Bearbeiten › umbenennen on a node, types the new label and ends the edit.</summary>
-    Private Shared Sub Rename(ByVal m As frmMain, ByVal key As String, ByVal text As String)
-        Dim n = Pick(m.tvMed, key)
-        Click(m.mnuRename)
-        WaitUntil(Function() m.tvMed.Controls.OfType(Of TextBox)().Any(Function(t) t.Visible))
-        User.Ui(Sub() m.tvMed.Controls.OfType(Of TextBox)().First(Function(t) t.Visible).Text = text)
-        User.Start(Sub() n.EndEdit(False))
-        Thread.Sleep(300)
     End Sub
 
     <Fact>
@@ -497,5 +492,27 @@ Public Class MainWindowTests
                                 End Using
                             End Function)
         Assert.True(inked > 100, "The tree was not drawn on the page: " & inked)
+    End Sub
+    <Fact>
+    Public Sub DragARemedyFromAnotherDatabasesWindowCopiesItWithItsData()
+        Dim m = User.Main()
+        Dim u = Unique()
+        Dim w = OpenWindow(m, NewDatabase())
+        Dim c = MakeRemedy(w, "Copy" & u, {"L" & u}, {"K" & u & "|S" & u, "|T" & u})
+        Dim source = User.Ui(Function() w.tvMed.Nodes.Find("Med" & c, True)(0))
+        Assert.Equal(DragDropEffects.Copy, DragOnto(source, m.tvMed, "Root"))
+        WaitUntil(Function() m.lclsDBRep.Medikamente.Select("Name = 'Copy" & u & "'").Length = 1)
+        Dim med = User.Ui(Function() CType(m.lclsDBRep.Medikamente.Select("Name = 'Copy" & u & "'")(0), dsRep.MedikamenteRow))
+        Assert.Equal({"L" & u}, User.Ui(Function() med.GetLeitsymptomeOfMedikamentRows().Select(Function(r) r.LeitsymptomeRow.Name).ToArray()))
+        Assert.Equal({"K" & u & "|S" & u, "|T" & u}, User.Ui(Function() med.GetSymptomeOFMedikamentRows().Select(Function(r) If(r.SymptomeRow.KoerperTeileRow Is Nothing, "", r.SymptomeRow.KoerperTeileRow.Name) & "|" & r.SymptomeRow.Text).OrderBy(Function(t) t, StringComparer.Ordinal).ToArray()))
+        Assert.True(NodeExists(m, "Med" & med.ID))
+        Assert.True(NodeExists(m, LSKey(m, med.ID, "L" & u)))
+        Assert.True(NodeExists(m, SymptomKey(m, med.ID, "S" & u)))
+        ' Dragged once more, the copy is refused as a double.
+        DragOnto(source, m.tvMed, "Med" & med.ID)
+        User.Answer("OK")
+        Click(w.mnuCloseWindow)
+        User.Answer("No")
+        WaitUntil(Function() w.IsDisposed OrElse Not w.Visible)
     End Sub
 End Class
