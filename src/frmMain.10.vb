@@ -228,7 +228,7 @@ Partial Friend Class frmMain
 
         Dim lMedRow As dsRep.MedikamenteRow
         lMedRow = _frmAddMed.AddMedikament()
-        Me.Enabled = True ' frmAddMed ends by hiding itself, which leaves the window disabled under Mono
+        EnableForms()
         If Not lMedRow Is Nothing Then
             addNewMedNode(lMedRow, Nothing, Nothing)
         End If

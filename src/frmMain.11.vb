@@ -133,6 +133,16 @@ Partial Friend Class frmMain
         Return CType(Node.Tag, dsRep.MedikamenteRow)
     End Function
 
+    ''' <summary>
+    ''' The add and edit dialogs end by hiding themselves. Mono enables the windows a dialog
+    ''' disabled only when it closes, so they are enabled here, as initTreeviewT does for its own.
+    ''' </summary>
+    Private Sub EnableForms()
+        For Each frm As Form In Application.OpenForms
+            frm.Enabled = True
+        Next
+    End Sub
+
     Private Sub mnuAdd_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAdd.Click, mnuC_add.Click
         On Error GoTo ErrHandler
         gStatus = "frmMain.mnuAdd_Click Start"
@@ -165,9 +175,7 @@ Partial Friend Class frmMain
             Case Else
                 Err.Raise(ErrfrmMain_mnuAdd_ClickElse, "frmMain.mnuAdd_Click", GetLang("AddNotPossible", "Hier kann nichts hinzugefügt werden!", "general"))
         End Select
-        ' The dialogs end by hiding themselves; Mono enables the window again only when a dialog
-        ' closes, so it is enabled here as initTreeviewT does.
-        Me.Enabled = True
+        EnableForms()
         Exit Sub
 ErrHandler:
         Dim stErr As String = "Status: " & gStatus & vbCrLf & "Fehler in frmMain.mnuAdd_Click" & vbCrLf & MakeErrText(Err)

@@ -165,7 +165,7 @@ If Not mSelNode Is Nothing Then
 		Med = mSelNode.Tag
 		SelMed = mSelNode
 		_frmAddMed.editMedikament(Med)
-		Me.Enabled = True ' frmAddMed ends by hiding itself, which leaves the window disabled under Mono
+		EnableForms()
 		' The node label is synced to the name that was saved in the dialog.
 		SelMed.Text = Med.Name
 	Case Else

@@ -361,8 +361,19 @@ Public Class MainWindowTests
         ' Fenster › Instanzen › "Fenster N" and Parent anzeigen switch between them.
         Click(item)
         Click(w.mnuShowParent)
-        ' Datei › schliessen closes the new window and takes it off the Fenster menu.
+        ' Hinzufügen on the new window's root adds a remedy through frmAddMed; both windows stay
+        ' usable after the dialog.
+        Pick(w.tvMed, "Root")
+        Click(w.mnuAdd)
+        Dim f = User.WaitFor("frmAddMed")
+        User.Type(f, "txtMedName", "InSecond")
+        User.Click(f, "OK")
+        WaitUntil(Function() w.tvMed.Nodes(0).Nodes.Cast(Of TreeNode).Any(Function(n) n.Text = "InSecond"))
+        Assert.True(User.Ui(Function() m.Enabled AndAlso w.Enabled))
+        ' Datei › schliessen closes the new window (its change not saved) and takes it off the
+        ' Fenster menu.
         Click(w.mnuCloseWindow)
+        User.Answer("No")
         WaitUntil(Function() w.IsDisposed OrElse Not w.Visible)
         Assert.Empty(WindowItems(m))
         ' Fenster › Alle schließen closes every other window.
