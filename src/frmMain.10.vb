@@ -201,11 +201,10 @@ Partial Friend Class frmMain
                 _clsdbRep.ExecuteCommand("DELETE FROM KoerperTeile")
                 _clsdbRep.ExecuteCommand("DELETE FROM FavFolder")
                 _clsdbRep.ExecuteCommand("DELETE FROM Medikamente")
-                ' The in-memory dataset is cleared and refilled, and the favourites menu and the
-                ' tree are rebuilt, so nothing shown still refers to deleted rows.
+                ' The in-memory dataset is cleared and refilled, and the tree is rebuilt, so
+                ' nothing shown still refers to deleted rows.
                 _clsdbRep.Clear()
                 _clsdbRep.FillDSREPT()
-                InitFav()
                 RefreshTreeView()
                 Me.Cursor = Cursors.Default
             End If

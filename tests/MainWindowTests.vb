@@ -22,12 +22,14 @@ Public Class MainWindowTests
         GetType(Control).GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, New Object() {e})
     End Sub
 
-    ''' <summary>Presses the mouse on a node (which sets the menus) and clicks it.</summary>
+    ''' <summary>Presses and releases the mouse on a node (the press sets the menus) and clicks it.</summary>
     Private Shared Function Pick(ByVal tv As TreeView, ByVal key As String, Optional ByVal button As MouseButtons = MouseButtons.Left) As TreeNode
         User.Ui(Sub()
                     Dim n = tv.Nodes.Find(key, True)(0)
                     n.EnsureVisible()
-                    Raise(tv, "OnMouseDown", New MouseEventArgs(button, 1, n.Bounds.X + 2, n.Bounds.Y + 2, 0))
+                    Dim e As New MouseEventArgs(button, 1, n.Bounds.X + 2, n.Bounds.Y + 2, 0)
+                    Raise(tv, "OnMouseDown", e)
+                    Raise(tv, "OnMouseUp", e)
                 End Sub)
         Return User.SelectNode(tv, key, button)
     End Function
