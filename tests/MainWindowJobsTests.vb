@@ -80,6 +80,7 @@ Public Class MainWindowJobsTests
     ''' timer shows there.</summary>
     Private Shared Function Hover(ByVal m As frmMain, ByVal n As TreeNode) As String
         Dim tipWindow = GetType(ToolTip).GetField("tooltip_window", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        User.Ui(Sub() n.EnsureVisible()) ' the mouse reaches only a node in view
         For Each dx In {4, 5}
             User.Ui(Sub() GetType(Control).GetMethod("OnMouseMove", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(m.tvMed, New Object() {New MouseEventArgs(MouseButtons.None, 0, n.Bounds.X + dx, n.Bounds.Y + 3, 0)}))
         Next

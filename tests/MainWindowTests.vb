@@ -356,10 +356,13 @@ Public Class MainWindowTests
         Dim item = User.Ui(Function() m.mnuInstances.DropDownItems.Cast(Of ToolStripItem)().Single(Function(i) i.Tag Is w))
         Assert.StartsWith("Fenster ", User.Ui(Function() item.Text))
         ' The same file is refused.
+        Dim windows = Function() User.Ui(Function() Application.OpenForms.OfType(Of frmMain)().Where(Function(x) x.Visible).ToList())
+        Dim before = windows()
         Click(m.mnuOpenNewWindow)
         ChooseFile(second)
         User.Answer("OK")
-        Assert.Equal(2, User.Ui(Function() Application.OpenForms.OfType(Of frmMain)().Count()))
+        Thread.Sleep(300)
+        Assert.Equal(before, windows())
         ' Fenster › Instanzen › "Fenster N" and Parent anzeigen switch between them.
         Click(item)
         Click(w.mnuShowParent)
@@ -383,7 +386,7 @@ Public Class MainWindowTests
         Dim w2 = OpenWindow(m, NewDatabase())
         Assert.Equal(2, WindowItems(m).Length)
         Click(m.mnuCloseAllInstances)
-        WaitUntil(Function() Application.OpenForms.OfType(Of frmMain)().Count() = 1)
+        WaitUntil(Function() w1.IsDisposed AndAlso w2.IsDisposed)
         Assert.Empty(WindowItems(m))
         Assert.True(User.Ui(Function() m.Visible AndAlso m.Enabled))
     End Sub
