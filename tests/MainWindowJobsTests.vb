@@ -98,7 +98,12 @@ Public Class MainWindowJobsTests
         User.Menu(m, menu)
         Dim deadline = Now.AddSeconds(20)
         Do
-            Dim f = User.Ui(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible AndAlso (TypeOf x Is T OrElse x.GetType().Name = "MessageBoxForm")))
+            ' The notice opens in the dialog's Load, while the dialog already counts as visible:
+            ' the dialog is ready only once no message box is open over it.
+            Dim f = User.Ui(Function()
+                                Dim open = Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible).ToList()
+                                Return If(open.FirstOrDefault(Function(x) x.GetType().Name = "MessageBoxForm"), open.FirstOrDefault(Function(x) TypeOf x Is T))
+                            End Function)
             If TypeOf f Is T Then Return CType(f, T)
             If f IsNot Nothing Then User.Answer("OK")
             If Now > deadline Then Throw New TimeoutException(GetType(T).Name & " did not open.")
@@ -539,19 +544,17 @@ Public Class MainWindowJobsTests
             If Not User.Ui(Function() m.mnuAutoSelectSymptoms.Checked) Then User.Ui(Sub() m.mnuAutoSelectSymptoms.PerformClick())
             f = Search2(m, "", r.T & "puls", wholeWord:=True)
             User.Click(f, "OK")
-            Thread.Sleep(300)
+            User.Idle()
+            ' The symptom window's first start also rebuilds the main tree; the user waits for it.
             User.Menu(m, "mnuSymptome")
-            Dim deadline = Now.AddSeconds(10)
-            Do While symptoms().Length = 0 AndAlso Now < deadline
-                Thread.Sleep(100)
-            Loop
+            User.Idle()
             Assert.Equal({"Angst " & r.T & "dunkel", "Schmerz " & r.T & "puls", r.T & "Kopf"}, symptoms())
 
             User.Ui(Sub() m.mnuAutoSelectSymptoms.PerformClick())
             Assert.Equal("False", GetSetting("nordevel", "Settings", "AutoSelectSymptoms", ""))
             f = Search2(m, "", r.T & "pulsierend")
             User.Click(f, "OK")
-            Thread.Sleep(300)
+            User.Idle()
             Assert.Equal(Names(r, r.Beta), Shown(m))
             Assert.Equal({"Angst " & r.T & "dunkel", "Schmerz " & r.T & "puls", r.T & "Kopf"}, symptoms())
         Finally

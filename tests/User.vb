@@ -146,4 +146,18 @@ Friend Module User
         If text IsNot Nothing Then Ui(Sub() f.Controls.OfType(Of TextBox)().First().Text = text)
         Click(f, If(text Is Nothing, "Cancel", "OK"))
     End Sub
+
+    ''' <summary>Waits until the program has done what it was asked and waits for the user, as a user
+    ''' waits for the wait cursor to go: its message loop (or an open dialog's) has run dry. Work
+    ''' that pumps with DoEvents on the way is not idle yet.</summary>
+    Friend Sub Idle(Optional ByVal seconds As Integer = 20)
+        Dim done As New ManualResetEvent(False)
+        Dim h As EventHandler = Sub(s, e) done.Set()
+        Ui(Sub() AddHandler Application.Idle, h)
+        Try
+            If Not done.WaitOne(seconds * 1000) Then Throw New TimeoutException("The program did not become idle.")
+        Finally
+            Ui(Sub() RemoveHandler Application.Idle, h)
+        End Try
+    End Sub
 End Module
