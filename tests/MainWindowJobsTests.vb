@@ -116,7 +116,7 @@ Public Class MainWindowJobsTests
         Dim f = User.WaitFor("MessageBoxForm")
         Dim text = User.Ui(Function() CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
         User.Click(f, button)
-        Thread.Sleep(200)
+        User.Idle()
         Return text
     End Function
 
@@ -194,7 +194,7 @@ Public Class MainWindowJobsTests
         User.Ui(Sub() f.txtBed.Text = "verworfen")
         User.Click(f, "hinzufügen")
         User.Click(f, "Abbrechen")
-        Thread.Sleep(200)
+        User.Idle()
         Dim term = "Schmerz " & r.T & "puls"
         Assert.Empty(User.Ui(Function() m._clsdbRep.Fachbegriffe.Select("Text = '" & term & "'")))
         Assert.Empty(User.Ui(Function() m._clsdbRep.Bedeutungen.Select("Text = 'verworfen'")))
@@ -408,7 +408,7 @@ Public Class MainWindowJobsTests
         Try
             f = Search2(m, "", r.T & "puls", wholeWord:=True)
             User.Click(f, "OK")
-            Thread.Sleep(300)
+            User.Idle()
             Assert.Equal(Names(r, r.Alpha, r.Gamma), Shown(m))
 
             f = Search2(m, r.T & "dunkel", "")
@@ -418,7 +418,7 @@ Public Class MainWindowJobsTests
             User.Ui(Sub() e.txtEdit.Text &= " AND Name = '" & r.Name(r.Beta) & "'")
             User.Start(Sub() e.mnuClose.PerformClick())
             Assert.Contains("Änderungen speichern?", Message("Yes"))
-            Thread.Sleep(300)
+            User.Idle()
             Assert.Equal(Names(r, r.Beta), Shown(m))
 
             f = Search2(m, "", r.T & "nichts")
@@ -441,7 +441,7 @@ Public Class MainWindowJobsTests
         Dim run = Sub(leit As String, sympt As String, whole As Boolean, setup As Action(Of frmSearch2))
                       f = Search2(m, leit, sympt, whole, setup)
                       User.Click(f, "OK")
-                      Thread.Sleep(300)
+                      User.Idle()
                   End Sub
         Try
             run(r.T & "dunkel", r.T & "puls", True, Nothing)
@@ -609,7 +609,7 @@ Public Class MainWindowJobsTests
             User.Menu(log, "mnuSend")
             ' Then the mail program is started through the system; where none is registered (as
             ' here) that start fails after the clipboard is filled.
-            Thread.Sleep(500)
+            User.Idle()
             If User.Ui(Function() Application.OpenForms.Cast(Of Form).Any(Function(x) x.Visible AndAlso x.GetType().Name = "MessageBoxForm")) Then User.Answer("Ignore")
             Dim clip = User.Ui(Function() Clipboard.GetText())
             Assert.Equal(Right(text, Math.Min(5000, text.Length)), clip)

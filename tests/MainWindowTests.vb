@@ -180,7 +180,7 @@ Public Class MainWindowTests
         WaitUntil(Function() m.tvMed.Controls.OfType(Of TextBox)().Any(Function(t) t.Visible))
         User.Ui(Sub() m.tvMed.Controls.OfType(Of TextBox)().First(Function(t) t.Visible).Text = text)
         User.Start(Sub() n.EndEdit(False))
-        Thread.Sleep(300)
+        User.Idle()
     End Sub
 #End Region
 
@@ -361,7 +361,7 @@ Public Class MainWindowTests
         Click(m.mnuOpenNewWindow)
         ChooseFile(second)
         User.Answer("OK")
-        Thread.Sleep(300)
+        User.Idle()
         Assert.Equal(before, windows())
         ' Fenster › Instanzen › "Fenster N" and Parent anzeigen switch between them.
         Click(item)
@@ -401,7 +401,7 @@ Public Class MainWindowTests
         ' Cancel keeps the window open, also under Fenster › Alle schließen.
         Click(m.mnuCloseAllInstances)
         User.Answer("Cancel")
-        Thread.Sleep(500)
+        User.Idle()
         Assert.False(User.Ui(Function() Application.OpenForms.OfType(Of Form)().Any(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm")))
         Assert.True(User.Ui(Function() w.Visible AndAlso Not w.IsDisposed))
         Assert.Single(WindowItems(m))
@@ -416,7 +416,7 @@ Public Class MainWindowTests
         MakeRemedy(m, "Keep" & u, {}, {})
         User.Start(Sub() m.Close())
         User.Answer("Cancel")
-        Thread.Sleep(300)
+        User.Idle()
         Assert.True(User.Ui(Function() m.Visible AndAlso Not m.IsDisposed))
     End Sub
 
