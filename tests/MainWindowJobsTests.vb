@@ -98,7 +98,12 @@ Public Class MainWindowJobsTests
         User.Menu(m, menu)
         Dim deadline = Now.AddSeconds(20)
         Do
-            Dim f = User.Ui(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible AndAlso (TypeOf x Is T OrElse x.GetType().Name = "MessageBoxForm")))
+            ' The notice opens in the dialog's Load, while the dialog already counts as visible:
+            ' the dialog is ready only once no message box is open over it.
+            Dim f = User.Ui(Function()
+                                Dim open = Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible).ToList()
+                                Return If(open.FirstOrDefault(Function(x) x.GetType().Name = "MessageBoxForm"), open.FirstOrDefault(Function(x) TypeOf x Is T))
+                            End Function)
             If TypeOf f Is T Then Return CType(f, T)
             If f IsNot Nothing Then User.Answer("OK")
             If Now > deadline Then Throw New TimeoutException(GetType(T).Name & " did not open.")
@@ -111,7 +116,7 @@ Public Class MainWindowJobsTests
         Dim f = User.WaitFor("MessageBoxForm")
         Dim text = User.Ui(Function() CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
         User.Click(f, button)
-        Thread.Sleep(200)
+        User.Idle()
         Return text
     End Function
 
@@ -189,7 +194,7 @@ Public Class MainWindowJobsTests
         User.Ui(Sub() f.txtBed.Text = "verworfen")
         User.Click(f, "hinzufügen")
         User.Click(f, "Abbrechen")
-        Thread.Sleep(200)
+        User.Idle()
         Dim term = "Schmerz " & r.T & "puls"
         Assert.Empty(User.Ui(Function() m._clsdbRep.Fachbegriffe.Select("Text = '" & term & "'")))
         Assert.Empty(User.Ui(Function() m._clsdbRep.Bedeutungen.Select("Text = 'verworfen'")))
@@ -403,7 +408,7 @@ Public Class MainWindowJobsTests
         Try
             f = Search2(m, "", r.T & "puls", wholeWord:=True)
             User.Click(f, "OK")
-            Thread.Sleep(300)
+            User.Idle()
             Assert.Equal(Names(r, r.Alpha, r.Gamma), Shown(m))
 
             f = Search2(m, r.T & "dunkel", "")
@@ -413,7 +418,7 @@ Public Class MainWindowJobsTests
             User.Ui(Sub() e.txtEdit.Text &= " AND Name = '" & r.Name(r.Beta) & "'")
             User.Start(Sub() e.mnuClose.PerformClick())
             Assert.Contains("Änderungen speichern?", Message("Yes"))
-            Thread.Sleep(300)
+            User.Idle()
             Assert.Equal(Names(r, r.Beta), Shown(m))
 
             f = Search2(m, "", r.T & "nichts")
@@ -436,7 +441,7 @@ Public Class MainWindowJobsTests
         Dim run = Sub(leit As String, sympt As String, whole As Boolean, setup As Action(Of frmSearch2))
                       f = Search2(m, leit, sympt, whole, setup)
                       User.Click(f, "OK")
-                      Thread.Sleep(300)
+                      User.Idle()
                   End Sub
         Try
             run(r.T & "dunkel", r.T & "puls", True, Nothing)
@@ -539,19 +544,17 @@ Public Class MainWindowJobsTests
             If Not User.Ui(Function() m.mnuAutoSelectSymptoms.Checked) Then User.Ui(Sub() m.mnuAutoSelectSymptoms.PerformClick())
             f = Search2(m, "", r.T & "puls", wholeWord:=True)
             User.Click(f, "OK")
-            Thread.Sleep(300)
+            User.Idle()
+            ' The symptom window's first start also rebuilds the main tree; the user waits for it.
             User.Menu(m, "mnuSymptome")
-            Dim deadline = Now.AddSeconds(10)
-            Do While symptoms().Length = 0 AndAlso Now < deadline
-                Thread.Sleep(100)
-            Loop
+            User.Idle()
             Assert.Equal({"Angst " & r.T & "dunkel", "Schmerz " & r.T & "puls", r.T & "Kopf"}, symptoms())
 
             User.Ui(Sub() m.mnuAutoSelectSymptoms.PerformClick())
             Assert.Equal("False", GetSetting("nordevel", "Settings", "AutoSelectSymptoms", ""))
             f = Search2(m, "", r.T & "pulsierend")
             User.Click(f, "OK")
-            Thread.Sleep(300)
+            User.Idle()
             Assert.Equal(Names(r, r.Beta), Shown(m))
             Assert.Equal({"Angst " & r.T & "dunkel", "Schmerz " & r.T & "puls", r.T & "Kopf"}, symptoms())
         Finally
@@ -606,7 +609,7 @@ Public Class MainWindowJobsTests
             User.Menu(log, "mnuSend")
             ' Then the mail program is started through the system; where none is registered (as
             ' here) that start fails after the clipboard is filled.
-            Thread.Sleep(500)
+            User.Idle()
             If User.Ui(Function() Application.OpenForms.Cast(Of Form).Any(Function(x) x.Visible AndAlso x.GetType().Name = "MessageBoxForm")) Then User.Answer("Ignore")
             Dim clip = User.Ui(Function() Clipboard.GetText())
             Assert.Equal(Right(text, Math.Min(5000, text.Length)), clip)
