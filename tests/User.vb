@@ -160,4 +160,10 @@ Friend Module User
             Ui(Sub() RemoveHandler Application.Idle, h)
         End Try
     End Sub
+
+    ''' <summary>Makes a window the active one, as a click on it does under a window manager (the test
+    ''' display has none, so the program sees Activated only from here).</summary>
+    Friend Sub Activate(ByVal f As Form)
+        Ui(Sub() GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, New Object() {EventArgs.Empty}))
+    End Sub
 End Module

@@ -1,0 +1,184 @@
+Imports System.Drawing
+Imports System.Threading
+Imports System.Data.SQLite
+
+''' <summary>
+''' The symptoms window (Fenster › Symptome → frmSymptome) on three remedies that share symptoms:
+''' A and B share S1 and L1, B and C share S2; S3 ("S1 text" + " stechend") belongs to C, S4 to A.
+''' </summary>
+Public Class SymptomWindowTests
+
+    Private Class Remedies
+        Friend T As String
+        Friend A, B, C As dsRep.MedikamenteRow
+        Friend L1, L2 As dsRep.LeitsymptomeRow
+        Friend K1, K2 As dsRep.KoerperTeileRow
+        Friend S1, S2, S3, S4 As dsRep.SymptomeRow
+    End Class
+
+    ' Three remedies of a unique tag, saved to the file (the searches read the file).
+    Private Shared Function ThreeRemedies() As Remedies
+        Dim x As New Remedies With {.T = "x" & Guid.NewGuid().ToString("N").Substring(0, 6)}
+        Dim m = User.Main()
+        User.Ui(Sub()
+                    Dim db = m.lclsDBRep
+                    Dim med = Function(n As String) db.Medikamente.AddMedikamenteRow(db.getMaxMedID() + 1, n & x.T, False, False, False, False, 0, 0, "")
+                    x.A = med("Arnica") : x.B = med("Belladonna") : x.C = med("Calendula")
+                    x.L1 = db.AddLeitsymptom("Unruhe" & x.T) : x.L2 = db.AddLeitsymptom("Fieber" & x.T)
+                    x.K1 = db.InsertKT("Kopf" & x.T) : x.K2 = db.InsertKT("Haut" & x.T)
+                    x.S1 = db.AddSymptomeRow("Schmerz" & x.T, x.K1) : x.S2 = db.AddSymptomeRow("Schwindel" & x.T, x.K1)
+                    x.S3 = db.AddSymptomeRow("Schmerz" & x.T & " stechend", x.K2) : x.S4 = db.AddSymptomeRow("Roetung" & x.T, x.K2)
+                    db.InsertLeitsymptomIntoLSOM(x.L1, x.A) : db.InsertLeitsymptomIntoLSOM(x.L1, x.B) : db.InsertLeitsymptomIntoLSOM(x.L2, x.C)
+                    db.insertSymptomIntoSofMed(x.S1, x.A) : db.insertSymptomIntoSofMed(x.S1, x.B)
+                    db.insertSymptomIntoSofMed(x.S2, x.B) : db.insertSymptomIntoSofMed(x.S2, x.C)
+                    db.insertSymptomIntoSofMed(x.S3, x.C) : db.insertSymptomIntoSofMed(x.S4, x.A)
+                    db.SaveChanges(True, False)
+                End Sub)
+        Return x
+    End Function
+
+    ' Fenster › Symptome, the window comes to the front, Bearbeiten › aktualisieren.
+    Private Shared Function OpenSymptoms() As frmSymptome
+        Dim m = User.Main()
+        Click(m.mnuSymptome)
+        Dim s = CType(User.WaitFor("frmSymptome"), frmSymptome)
+        User.Activate(s)
+        User.Ui(Sub() s.mnuRefresh.PerformClick())
+        Return s
+    End Function
+
+    ' Clicks a menu item; returns at once, as the item may open a modal dialog.
+    Private Shared Sub Click(ByVal item As ToolStripItem)
+        User.Start(Sub() item.PerformClick())
+        Thread.Sleep(100)
+    End Sub
+
+    ' Clicks a node of the symptom tree: the mouse goes down on it (the window sets its menus), then
+    ' the node is clicked.
+    Private Shared Sub Pick(ByVal tv As TreeView, ByVal key As String)
+        User.Ui(Sub()
+                    Dim n = tv.Nodes.Find(key, True)(0)
+                    n.EnsureVisible()
+                    Dim b = n.Bounds
+                    GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tv, New Object() {New MouseEventArgs(MouseButtons.Left, 1, b.X + 2, b.Y + 2, 0)})
+                End Sub)
+        User.SelectNode(tv, key)
+    End Sub
+
+    Private Shared Function Node(ByVal tv As TreeView, ByVal key As String) As TreeNode
+        Return User.Ui(Function() tv.Nodes.Find(key, True).FirstOrDefault())
+    End Function
+
+    ' Waits until cond holds; the one-time notices ("Achtung! Diese Suche ...") are read and closed.
+    Private Shared Sub WaitUntil(ByVal cond As Func(Of Boolean), Optional ByVal what As String = "")
+        Dim deadline = Now.AddSeconds(20)
+        Do Until User.Ui(cond)
+            Dim box = User.Ui(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm"))
+            If box IsNot Nothing AndAlso BoxText(box).StartsWith("Achtung!") Then User.Click(box, "OK")
+            If Now > deadline Then Throw New TimeoutException(what)
+            Thread.Sleep(100)
+        Loop
+    End Sub
+
+    ' A row deleted from the data set: Deleted, or Detached when it was never saved.
+    Private Shared Function Gone(ByVal r As DataRow) As Boolean
+        Return r.RowState = DataRowState.Deleted OrElse r.RowState = DataRowState.Detached
+    End Function
+
+    Private Shared Function BoxText(ByVal box As Form) As String
+        Return User.Ui(Function() CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box)))
+    End Function
+
+    ' Answers the next message box and returns its text.
+    Private Shared Function Answer(ByVal button As String) As String
+        Dim box = User.WaitFor("MessageBoxForm")
+        Dim text = BoxText(box)
+        User.Click(box, button)
+        Return text
+    End Function
+
+    ' The user edits the label of a node (umbenennen, typing, Enter).
+    Private Shared Sub Rename(ByVal s As frmSymptome, ByVal n As TreeNode, ByVal text As String)
+        Pick(s.tvSympt, n.Name)
+        User.Ui(Sub()
+                    s.mnuRename.PerformClick()
+                    Dim tvType = GetType(TreeView)
+                    Dim box = CType(tvType.GetField("edit_text_box", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(s.tvSympt), Control)
+                    box.Text = text
+                    tvType.GetMethod("EndEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(s.tvSympt, New Object() {n})
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AddRenameDeleteAndRefreshLeadingSymptomsBodyPartsAndSymptoms()
+        Dim x = ThreeRemedies()
+        Dim s = OpenSymptoms()
+        Dim tv = s.tvSympt
+        Dim db = User.Main().lclsDBRep
+
+        ' Hinzufügen on the Leitsymptome folder: frmAddLS, a new name, OK.
+        Pick(tv, "Leitsymptome")
+        Click(s.mnuAdd)
+        Dim fLS = CType(User.WaitFor("frmAddLS"), frmAddLS)
+        User.Ui(Sub() fLS.lstLs.Text = "Angst" & x.T)
+        User.Click(fLS, "OK")
+        Dim newLS As dsRep.LeitsymptomeRow = Nothing
+        WaitUntil(Function()
+                      newLS = db.Leitsymptome.Select("Name = 'Angst" & x.T & "'").Cast(Of dsRep.LeitsymptomeRow).FirstOrDefault()
+                      Return newLS IsNot Nothing AndAlso tv.Nodes.Find("LS" & newLS.ID, True).Length = 1
+                  End Function, "new leading symptom")
+        Dim lsKey = "LS" & User.Ui(Function() newLS.ID)
+        Assert.Equal("Leitsymptome", Node(tv, lsKey).Parent.Name)
+
+        ' Hinzufügen on a body part: frmAddSympt, a new symptom of that body part.
+        Pick(tv, "KT" & x.K1.ID)
+        Click(s.mnuAdd)
+        Dim fS = CType(User.WaitFor("frmAddSympt"), frmAddSympt)
+        User.Ui(Sub() fS.lstSymptome.Text = "Druck" & x.T)
+        User.Click(fS, "OK")
+        Dim newS As dsRep.SymptomeRow = Nothing
+        WaitUntil(Function()
+                      newS = db.Symptome.Select("Text = 'Druck" & x.T & "'").Cast(Of dsRep.SymptomeRow).FirstOrDefault()
+                      Return newS IsNot Nothing AndAlso tv.Nodes.Find("Sympt" & newS.ID, True).Length = 1
+                  End Function, "new symptom")
+        Dim sKey = "Sympt" & User.Ui(Function() newS.ID)
+        Assert.Equal(x.K1.ID, User.Ui(Function() newS.KoerperTeilID))
+        Assert.Equal("KT" & x.K1.ID, Node(tv, sKey).Parent.Name)
+
+        ' umbenennen: symptom, body part, leading symptom.
+        Rename(s, Node(tv, sKey), "Druckgefuehl" & x.T)
+        Rename(s, Node(tv, "KT" & x.K1.ID), "Schaedel" & x.T)
+        Rename(s, Node(tv, lsKey), "Furcht" & x.T)
+        Assert.Equal("Druckgefuehl" & x.T, User.Ui(Function() newS.Text))
+        Assert.Equal("Schaedel" & x.T, User.Ui(Function() x.K1.Name))
+        Assert.Equal("Furcht" & x.T, User.Ui(Function() newLS.Name))
+        Assert.Equal("Druckgefuehl" & x.T, Node(tv, sKey).Text)
+
+        ' Löschen: a symptom, a leading symptom, a body part (its symptoms become undefined).
+        Pick(tv, sKey)
+        Click(s.mnuDelete)
+        Assert.Equal("Symptom Druckgefuehl" & x.T & " löschen?", Answer("Yes"))
+        WaitUntil(Function() Gone(newS) AndAlso tv.Nodes.Find(sKey, True).Length = 0, "symptom deleted")
+
+        Pick(tv, lsKey)
+        Click(s.mnuDelete)
+        Answer("Yes")
+        WaitUntil(Function() Gone(newLS) AndAlso tv.Nodes.Find(lsKey, True).Length = 0, "leading symptom deleted")
+
+        Dim k2Key = "KT" & x.K2.ID
+        Pick(tv, k2Key)
+        Click(s.mnuDelete)
+        Answer("Yes")
+        Answer("Yes")
+        WaitUntil(Function() Gone(x.K2), "body part deleted")
+        Assert.True(User.Ui(Function() x.S4.IsKoerperTeilIDNull))
+        Assert.Equal("undefMed", Node(tv, "Sympt" & x.S4.ID).Parent.Name)
+
+        ' aktualisieren rebuilds the tree from the data.
+        User.Ui(Sub() tv.Nodes.Clear())
+        Click(s.mnuRefresh)
+        WaitUntil(Function() tv.Nodes.Find("Sympt" & x.S4.ID, True).Length = 1, "refreshed")
+        Assert.Equal("Schaedel" & x.T, Node(tv, "KT" & x.K1.ID).Text)
+        Assert.Empty(User.Ui(Function() tv.Nodes.Find(k2Key, True)))
+    End Sub
+End Class
