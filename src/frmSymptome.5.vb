@@ -205,7 +205,7 @@ ErrHandler:
         If strReturn <> "" Then
             strReturn = "Select * from Medikamente where " & strReturn
 
-            frmEdit.Edit(strReturn)
+            strReturn = frmEdit.Edit(strReturn)
             ' An empty string after editing skips the search.
             If strReturn <> "" Then
                 mfrmMain.InitTreeBySQL(strReturn, False, False, False)

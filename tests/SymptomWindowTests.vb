@@ -80,6 +80,38 @@ Public Class SymptomWindowTests
         Loop
     End Sub
 
+    ' Abfragen › Ein, with Abfragemodus, Automatische Selektion and Automatische Suche as given
+    ' (each assignment is the user's click on that item).
+    Private Shared Sub QueryMode(ByVal s As frmSymptome, Optional ByVal wide As Boolean = False, Optional ByVal autoSelect As Boolean = False, Optional ByVal autoAnd As Boolean = False, Optional ByVal autoOr As Boolean = False)
+        User.Ui(Sub()
+                    s.mnuAutoQueryAnd.Checked = False
+                    s.mnuAutoQueryOr.Checked = False
+                    s.mnuAutoSelectWide.Checked = False
+                    s.mnuAutoSelectNarrow.Checked = autoSelect
+                    s.mnuQueryModeWide.Checked = wide
+                    If Not s.mnuQueryOn.Checked Then s.mnuQueryOn.PerformClick()
+                    s.mnuAutoQueryAnd.Checked = autoAnd
+                    s.mnuAutoQueryOr.Checked = autoOr
+                End Sub)
+    End Sub
+
+    ' Ticks (or unticks) the check box of a node.
+    Private Shared Sub Tick(ByVal s As frmSymptome, ByVal key As String, Optional ByVal value As Boolean = True)
+        User.Ui(Sub() s.tvSympt.Nodes.Find(key, True)(0).Checked = value)
+    End Sub
+
+    ' The remedies of this test that the main tree shows, by name.
+    Private Shared Function Shown(ByVal x As Remedies) As String
+        Return User.Ui(Function() String.Join(",", User.Main().tvMed.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).Where(Function(t) t.EndsWith(x.T)).Select(Function(t) t.Substring(0, t.Length - x.T.Length)).OrderBy(Function(t) t)))
+    End Function
+
+    ' Waits until the main tree shows just these remedies.
+    Private Shared Sub WaitShown(ByVal x As Remedies, ByVal names As String)
+        Dim deadline = Now.AddSeconds(20)
+        WaitUntil(Function() Shown(x) = names OrElse Now > deadline)
+        Assert.Equal(names, Shown(x))
+    End Sub
+
     ' A row deleted from the data set: Deleted, or Detached when it was never saved.
     Private Shared Function Gone(ByVal r As DataRow) As Boolean
         Return r.RowState = DataRowState.Deleted OrElse r.RowState = DataRowState.Detached
@@ -180,5 +212,31 @@ Public Class SymptomWindowTests
         WaitUntil(Function() tv.Nodes.Find("Sympt" & x.S4.ID, True).Length = 1, "refreshed")
         Assert.Equal("Schaedel" & x.T, Node(tv, "KT" & x.K1.ID).Text)
         Assert.Empty(User.Ui(Function() tv.Nodes.Find(k2Key, True)))
+    End Sub
+
+    <Fact>
+    Public Sub QueryModeSearchesAndOrAndEditSqlFilterTheMainTree()
+        Dim x = ThreeRemedies()
+        Dim s = OpenSymptoms()
+        QueryMode(s)
+        Assert.True(User.Ui(Function() s.tvSympt.CheckBoxes))
+        Tick(s, "Sympt" & x.S1.ID)
+        Tick(s, "Sympt" & x.S2.ID)
+
+        Click(s.mnuQuerySearchOr)
+        WaitShown(x, "Arnica,Belladonna,Calendula")
+        Click(s.mnuQuerySearch)
+        WaitShown(x, "Belladonna")
+
+        ' Edit SQL: the user narrows the query in frmEdit and keeps the change.
+        Tick(s, "Sympt" & x.S2.ID, False)
+        Click(s.mnuQueryEditSQL)
+        Dim ed = CType(User.WaitFor("frmEdit"), frmEdit)
+        Dim sql = User.Ui(Function() ed.txtEdit.Text)
+        Assert.Equal("Select * from Medikamente where ID in (Select MedikamentID from SymptomeOfMedikament where SymptomID = " & x.S1.ID & ")", sql)
+        User.Ui(Sub() ed.txtEdit.Text = sql & " AND Name = 'Arnica" & x.T & "'")
+        Click(ed.mnuClose)
+        Assert.Equal("Änderungen speichern?", Answer("Yes"))
+        WaitShown(x, "Arnica")
     End Sub
 End Class
