@@ -239,4 +239,77 @@ Public Class SymptomWindowTests
         Assert.Equal("Änderungen speichern?", Answer("Yes"))
         WaitShown(x, "Arnica")
     End Sub
+
+    ' The query rules: narrow matches the ticked symptom, wide every symptom containing its text;
+    ' leading symptoms join the symptom part with AND / OR; no match keeps the tree; AND takes at
+    ' most six ticked symptoms.
+    <Fact>
+    Public Sub QueryRulesWideNarrowLeadingSymptomsNoMatchAndTheSixSymptomCap()
+        Dim x = ThreeRemedies()
+        Dim s = OpenSymptoms()
+        QueryMode(s)
+        Tick(s, "Sympt" & x.S1.ID)
+        Click(s.mnuQuerySearch)
+        WaitShown(x, "Arnica,Belladonna")
+        QueryMode(s, wide:=True)
+        Click(s.mnuQuerySearch)
+        WaitShown(x, "Arnica,Belladonna,Calendula")
+
+        QueryMode(s)
+        Tick(s, "LS" & x.L2.ID)
+        Click(s.mnuQuerySearchOr)
+        WaitShown(x, "Arnica,Belladonna,Calendula")
+        Click(s.mnuQuerySearch)
+        Assert.Equal("Keine Daten gefunden!", Answer("OK"))
+        WaitShown(x, "Arnica,Belladonna,Calendula")
+
+        ' Seven ticked symptoms (Haut before Kopf, Schwindel last): AND stops after the sixth.
+        Tick(s, "LS" & x.L2.ID, False)
+        User.Ui(Sub()
+                    Dim db = User.Main().lclsDBRep
+                    For i = 1 To 3
+                        db.insertSymptomIntoSofMed(db.AddSymptomeRow("Extra" & i & x.T, x.K1), x.A)
+                    Next
+                    db.SaveChanges(True, False)
+                End Sub)
+        Click(s.mnuRefresh)
+        QueryMode(s)
+        For Each key In User.Ui(Function() s.tvSympt.Nodes.Find("KT" & x.K1.ID, True)(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Name).ToList())
+            Tick(s, key)
+        Next
+        Tick(s, "Sympt" & x.S3.ID)
+        Tick(s, "Sympt" & x.S4.ID)
+        Click(s.mnuQueryEditSQL)
+        Assert.Equal("Maximale Größe der Abfrage erreicht!", Answer("OK"))
+        Dim ed = CType(User.WaitFor("frmEdit"), frmEdit)
+        Dim sql = User.Ui(Function() ed.txtEdit.Text)
+        Assert.Equal(6, (sql.Length - sql.Replace("SymptomID = ", "").Length) \ "SymptomID = ".Length)
+        Assert.DoesNotContain("SymptomID = " & x.S2.ID & ")", sql)
+        Click(ed.mnuClose)
+        Assert.Equal("Keine Daten gefunden!", Answer("OK"))
+    End Sub
+
+    ' Automatische Selektion narrows the symptom tree to what the matching remedies have, with the
+    ' ticked ones kept; Automatische Suche Und / Oder filters the main tree at each tick.
+    <Fact>
+    Public Sub AutomaticSelectionAndSearchFollowEachTick()
+        Dim x = ThreeRemedies()
+        Dim s = OpenSymptoms()
+        QueryMode(s, autoSelect:=True, autoAnd:=True)
+        Tick(s, "Sympt" & x.S1.ID)
+        WaitShown(x, "Arnica,Belladonna")
+        Assert.NotNull(Node(s.tvSympt, "Sympt" & x.S4.ID))
+        Assert.Null(Node(s.tvSympt, "Sympt" & x.S3.ID))
+        Assert.True(User.Ui(Function() s.tvSympt.Nodes.Find("Sympt" & x.S1.ID, True)(0).Checked))
+
+        Tick(s, "Sympt" & x.S2.ID)
+        WaitShown(x, "Belladonna")
+        Assert.Null(Node(s.tvSympt, "Sympt" & x.S4.ID))
+        Assert.Equal("LS" & x.L1.ID, User.Ui(Function() String.Join(",", s.tvSympt.Nodes.Find("Leitsymptome", True)(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Name))))
+
+        User.Ui(Sub() s.mnuAutoQueryOr.PerformClick())
+        Assert.False(User.Ui(Function() s.mnuAutoQueryAnd.Checked))
+        WaitShown(x, "Arnica,Belladonna,Calendula")
+        QueryMode(s)
+    End Sub
 End Class
