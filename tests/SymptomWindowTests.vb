@@ -312,4 +312,126 @@ Public Class SymptomWindowTests
         WaitShown(x, "Arnica,Belladonna,Calendula")
         QueryMode(s)
     End Sub
+
+    ' The keys of the symptom nodes the symptom tree shows, sorted.
+    Private Shared Function SymptomKeys(ByVal s As frmSymptome) As String
+        Return User.Ui(Function() String.Join(",", s.tvSympt.Nodes.Find("Symptome", True)(0).Nodes.Cast(Of TreeNode).SelectMany(Function(kt) kt.Nodes.Cast(Of TreeNode)).Select(Function(n) n.Name).OrderBy(Function(k) k)))
+    End Function
+
+    ' Symptome suchen: the search window (its one-time notice read), the texts typed, OK.
+    Private Shared Sub SearchSymptoms(ByVal s As frmSymptome, ByVal sympt As String, Optional ByVal sympt2 As String = "", Optional ByVal leit As String = "", Optional ByVal wholeWord As Boolean = False)
+        Click(s.mnuQuerySympt)
+        Dim fs As frmSearch = Nothing
+        WaitUntil(Function()
+                      fs = Application.OpenForms.OfType(Of frmSearch).FirstOrDefault(Function(f) f.Visible)
+                      Return fs IsNot Nothing AndAlso fs.Enabled
+                  End Function, "frmSearch")
+        User.Ui(Sub()
+                    fs._txtSympt_0.Text = sympt : fs._txtSympt_1.Text = sympt2 : fs._txtSympt_2.Text = ""
+                    fs._txtLeit_0.Text = leit : fs._txtLeit_1.Text = "" : fs._txtLeit_2.Text = ""
+                    fs.chkWholeWord.Checked = wholeWord
+                End Sub)
+        User.Click(fs, "OK")
+        WaitUntil(Function() Not fs.Visible, "search done")
+    End Sub
+
+    ' Search and replace: the options, then the texts (typing resets the hits).
+    Private Shared Sub SearchReplaceOptions(ByVal sr As frmSRLSS, ByVal search As String, ByVal replace As String, Optional ByVal regex As Boolean = False, Optional ByVal wholeWord As Boolean = False, Optional ByVal matchCase As Boolean = False)
+        User.Ui(Sub()
+                    sr.chkLS.Checked = False : sr.chkSymptome.Checked = True
+                    sr.chkRegEx.Checked = regex : sr.chkHoleWord.Checked = wholeWord : sr.chkOptionCompare.Checked = matchCase
+                    sr.txtSearch.Text = "" : sr.txtSearch.Text = search : sr.txtreplace.Text = replace
+                End Sub)
+    End Sub
+
+    Private Shared Function OpenSearchReplace(ByVal s As frmSymptome) As frmSRLSS
+        Click(s.mnuSearchReplace)
+        If User.Ui(Function() s.Selected) Then Assert.Equal("Es sind nicht alle Symptome sichtbar, soll die Baumansicht aktualisiert werden?", Answer("Yes"))
+        Return CType(User.WaitFor("frmSRLSS"), frmSRLSS)
+    End Function
+
+    ' Runs SQL with its values as parameters on a connection of its own to the program's file.
+    Private Shared Sub Exec(ByVal c As SQLiteConnection, ByVal q As String, ByVal ParamArray v() As Object)
+        Using cmd As New SQLiteCommand(q, c)
+            For Each p In v
+                cmd.Parameters.Add(New SQLiteParameter With {.Value = p})
+            Next
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    ' The rows a query reads from the file, fields joined with ":", rows with ",".
+    Private Shared Function Rows(ByVal con As String, ByVal q As String) As String
+        Using c As New SQLiteConnection(con)
+            c.Open()
+            Using cmd As New SQLiteCommand(q, c), r = cmd.ExecuteReader()
+                Dim l As New List(Of String)
+                While r.Read()
+                    l.Add(String.Join(":", Enumerable.Range(0, r.FieldCount).Select(Function(i) r(i).ToString())))
+                End While
+                Return String.Join(",", l)
+            End Using
+        End Using
+    End Function
+
+    ' Symptome suchen, Suchen und Ersetzen (plain, then a regex from the syntax menu), and
+    ' DBUtilities › doppelte Leitsymptome / Symptome löschen on a file that holds duplicates.
+    <Fact>
+    Public Sub SearchSearchAndReplaceAndDeleteDuplicates()
+        Dim x = ThreeRemedies()
+        Dim s = OpenSymptoms()
+        SearchSymptoms(s, "Schwindel" & x.T)
+        Assert.Equal("Sympt" & x.S2.ID, SymptomKeys(s))
+        Assert.Equal(0, User.Ui(Function() s.tvSympt.Nodes.Find("Leitsymptome", True)(0).Nodes.Count))
+
+        Dim sr = OpenSearchReplace(s)
+        Assert.True(SymptomKeys(s).Contains("Sympt" & x.S4.ID))
+        SearchReplaceOptions(sr, "Schwindel" & x.T, "Taumel" & x.T)
+        User.Click(sr, "Suchen")
+        Assert.Equal("1 Symptome gefunden", Answer("OK"))
+        User.Click(sr, "Ersetzen")
+        WaitUntil(Function() x.S2.Text = "Taumel" & x.T, "replaced")
+        Assert.Equal("Taumel" & x.T, Node(s.tvSympt, "Sympt" & x.S2.ID).Text)
+
+        ' ^ from the search syntax menu in front of (Schmerz...), $1 from the replace menu.
+        SearchReplaceOptions(sr, "(Schmerz" & x.T & ")", "Kopf", regex:=True)
+        User.Ui(Sub()
+                    sr.txtSearch.Select(0, 0)
+                    sr.cmnuRegExSearch.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "^").PerformClick()
+                    sr.txtreplace.Select(sr.txtreplace.TextLength, 0)
+                    sr.cmnuRegExReplace.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "$1").PerformClick()
+                End Sub)
+        Assert.Equal("^(Schmerz" & x.T & ")", User.Ui(Function() sr.txtSearch.Text))
+        Assert.Equal("Kopf$1", User.Ui(Function() sr.txtreplace.Text))
+        User.Click(sr, "Suchen")
+        Assert.Equal("2 Symptome gefunden", Answer("OK"))
+        User.Click(sr, "Alle ersetzen")
+        WaitUntil(Function() x.S3.Text = "KopfSchmerz" & x.T & " stechend", "replaced all")
+        Assert.Equal("KopfSchmerz" & x.T, User.Ui(Function() x.S1.Text))
+        User.Click(sr, "Schließen")
+
+        ' Duplicates written into the file: L1 again (linked to C), S4 again (linked to A and B).
+        Dim con = User.Ui(Function() User.Main().lclsDBRep.ConMed.ConnectionString)
+        Dim dupID = 900000 + New Random().Next(90000)
+        Using c As New SQLiteConnection(con)
+            c.Open()
+            Exec(c, "INSERT INTO Leitsymptome (ID, Name) VALUES (?, ?)", dupID, x.L1.Name)
+            Exec(c, "INSERT INTO LeitsymptomeOfMedikament (ID, MedikamentID, LeitsymptomID) VALUES (?, ?, ?)", dupID, x.C.ID, dupID)
+            Exec(c, "INSERT INTO Symptome (ID, Text, KoerperTeilID) VALUES (?, ?, ?)", dupID, x.S4.Text, x.K2.ID)
+            Exec(c, "INSERT INTO SymptomeOfMedikament (ID, MedikamentID, SymptomID) VALUES (?, ?, ?)", dupID, x.A.ID, dupID)
+            Exec(c, "INSERT INTO SymptomeOfMedikament (ID, MedikamentID, SymptomID) VALUES (?, ?, ?)", dupID + 1, x.B.ID, dupID)
+        End Using
+
+        Click(s.mnuDelDblLS)
+        WaitUntil(Function() Rows(con, "SELECT ID FROM Leitsymptome WHERE Name = '" & x.L1.Name & "'") = CStr(x.L1.ID), "duplicate leading symptom deleted")
+        Assert.Equal(CStr(x.L1.ID), Rows(con, "SELECT LeitsymptomID FROM LeitsymptomeOfMedikament WHERE ID = " & dupID))
+
+        ' frmSymptome tells the main window, which shows all remedies again.
+        User.Ui(Sub() User.Main().InitTreeBySQL("Select * from Medikamente where ID = " & x.A.ID))
+        WaitShown(x, "Arnica")
+        Click(s.mnuDelDblSympt)
+        WaitUntil(Function() Rows(con, "SELECT ID FROM Symptome WHERE Text = '" & x.S4.Text & "'") = CStr(x.S4.ID), "duplicate symptom deleted")
+        Assert.Equal(x.A.ID & ":" & x.S4.ID & "," & x.B.ID & ":" & x.S4.ID, Rows(con, "SELECT MedikamentID, SymptomID FROM SymptomeOfMedikament WHERE SymptomID = " & x.S4.ID & " ORDER BY MedikamentID"))
+        WaitShown(x, "Arnica,Belladonna,Calendula")
+    End Sub
 End Class
