@@ -434,4 +434,61 @@ Public Class SymptomWindowTests
         Assert.Equal(x.A.ID & ":" & x.S4.ID & "," & x.B.ID & ":" & x.S4.ID, Rows(con, "SELECT MedikamentID, SymptomID FROM SymptomeOfMedikament WHERE SymptomID = " & x.S4.ID & " ORDER BY MedikamentID"))
         WaitShown(x, "Arnica,Belladonna,Calendula")
     End Sub
+
+    Private Shared Function Keys(ByVal ParamArray rows() As dsRep.SymptomeRow) As String
+        Return String.Join(",", rows.Select(Function(r) "Sympt" & r.ID).OrderBy(Function(k) k))
+    End Function
+
+    ' Symptome suchen: the boxes are joined with OR, a leading symptom box fills the leading
+    ' symptoms, and "ganzes Wort suchen" matches whole words only.
+    <Fact>
+    Public Sub SymptomSearchJoinsItsBoxesWithOrAndMatchesWholeWords()
+        Dim x = ThreeRemedies()
+        Dim s = OpenSymptoms()
+        SearchSymptoms(s, "Schwindel" & x.T, "Roetung" & x.T, leit:="Unruhe" & x.T)
+        Assert.Equal(Keys(x.S2, x.S4), SymptomKeys(s))
+        Assert.Equal("LS" & x.L1.ID, User.Ui(Function() String.Join(",", s.tvSympt.Nodes.Find("Leitsymptome", True)(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Name))))
+        SearchSymptoms(s, "chmerz" & x.T)
+        Assert.Equal(Keys(x.S1, x.S3), SymptomKeys(s))
+        SearchSymptoms(s, "chmerz" & x.T, wholeWord:=True)
+        Assert.Equal("", SymptomKeys(s))
+        SearchSymptoms(s, "Schmerz" & x.T, wholeWord:=True)
+        Assert.Equal(Keys(x.S1, x.S3), SymptomKeys(s))
+    End Sub
+
+    ' Suchen und Ersetzen: part of a word or whole words only, case ignored or matched, stepping
+    ' through the hits with "weitersuchen", equal texts refused, a broken regex cannot be searched.
+    <Fact>
+    Public Sub SearchAndReplaceRulesWholeWordCaseSteppingEqualTextsAndBadRegex()
+        Dim x = ThreeRemedies()
+        Dim s = OpenSymptoms()
+        Dim sr = OpenSearchReplace(s)
+        Dim hits = Function(search As String, wholeWord As Boolean, matchCase As Boolean) As String
+                       SearchReplaceOptions(sr, search, "X", wholeWord:=wholeWord, matchCase:=matchCase)
+                       User.Click(sr, "Suchen")
+                       Return Answer("OK")
+                   End Function
+        Const NotFound = "Suchtext wurde unter den Symptomen nicht gefunden"
+        Assert.Equal("2 Symptome gefunden", hits("chmerz" & x.T, False, False))
+        Assert.Equal(NotFound, hits("chmerz" & x.T, True, False))
+        Assert.Equal("2 Symptome gefunden", hits("Schmerz" & x.T, True, False))
+        Assert.Equal(NotFound, hits("schmerz" & x.T, False, True))
+        Assert.Equal("2 Symptome gefunden", hits("schmerz" & x.T, False, False))
+
+        ' The hits in tree order: Haut (S3) before Kopf (S1); after the last one it starts again.
+        Assert.Equal("Sympt" & x.S3.ID, User.Ui(Function() s.tvSympt.SelectedNode.Name))
+        User.Click(sr, "weitersuchen")
+        WaitUntil(Function() s.tvSympt.SelectedNode.Name = "Sympt" & x.S1.ID, "second hit")
+        User.Click(sr, "weitersuchen")
+        Assert.Equal("Letzter Node erreicht! Wieder bei erstem starten?", Answer("Yes"))
+        WaitUntil(Function() s.tvSympt.SelectedNode.Name = "Sympt" & x.S3.ID, "first hit again")
+
+        SearchReplaceOptions(sr, "Schmerz" & x.T, "Schmerz" & x.T)
+        User.Click(sr, "Suchen")
+        Assert.Equal("Die beiden Texte sind gleich!", Answer("OK"))
+        SearchReplaceOptions(sr, "(Schmerz" & x.T, "X", regex:=True)
+        Assert.False(User.Ui(Function() sr.btnSearch.Enabled))
+        User.Click(sr, "Schließen")
+        Assert.Equal("Schmerz" & x.T, User.Ui(Function() x.S1.Text))
+    End Sub
 End Class
