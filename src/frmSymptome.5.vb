@@ -482,6 +482,9 @@ ErrHandler:
         gStatus = "frmSymptome.mnuQuerySympt_Click Start"
 
         _frmSearch.ShowDialog()
+        ' Under Mono a dialog closed by Hide leaves the windows it disabled disabled.
+        Me.Enabled = True
+        Me.mfrmMain.Enabled = True
         Exit Sub
 ErrHandler:
         Dim sText As String = "Status: " & gStatus & vbNewLine & "Fehler in frmSymptome.mnuQuerySympt_Click" & vbNewLine & MakeErrText(Err())
