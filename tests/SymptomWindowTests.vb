@@ -491,4 +491,77 @@ Public Class SymptomWindowTests
         User.Click(sr, "Schließen")
         Assert.Equal("Schmerz" & x.T, User.Ui(Function() x.S1.Text))
     End Sub
+
+    ' Drags a node over the node with the given key in a tree and lets it go there, as the mouse
+    ' does: DragOver, then DragDrop at the target's screen point, with the node as the data.
+    ' Returns the effect DragOver showed and the one DragDrop set.
+    Private Shared Function Drop(ByVal source As TreeNode, ByVal tv As TreeView, ByVal key As String) As String
+        Return User.Ui(Function()
+                           Dim t = tv.Nodes.Find(key, True)(0)
+                           t.EnsureVisible()
+                           Dim p = tv.PointToScreen(New Point(t.Bounds.X + 2, t.Bounds.Y + t.Bounds.Height \ 2))
+                           Dim data As New DataObject(source)
+                           Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                           Dim over As New DragEventArgs(data, 0, p.X, p.Y, DragDropEffects.Copy Or DragDropEffects.Move, DragDropEffects.None)
+                           GetType(Control).GetMethod("OnDragOver", flags).Invoke(tv, New Object() {over})
+                           Dim down As New DragEventArgs(data, 0, p.X, p.Y, DragDropEffects.Copy Or DragDropEffects.Move, over.Effect)
+                           If over.Effect <> DragDropEffects.None Then GetType(Control).GetMethod("OnDragDrop", flags).Invoke(tv, New Object() {down})
+                           Return over.Effect.ToString() & "/" & down.Effect.ToString()
+                       End Function)
+    End Function
+
+    ' Drag and drop: a symptom onto another body part in the window, a symptom onto a remedy in
+    ' the main window.
+    <Fact>
+    Public Sub DragASymptomOntoABodyPartAndOntoARemedyOfTheMainWindow()
+        Dim x = ThreeRemedies()
+        Dim s = OpenSymptoms()
+        Dim m = User.Main()
+        Assert.Equal("Move/Move", Drop(Node(s.tvSympt, "Sympt" & x.S4.ID), s.tvSympt, "KT" & x.K1.ID))
+        Assert.Equal(x.K1.ID, User.Ui(Function() x.S4.KoerperTeilID))
+        Assert.Equal("KT" & x.K1.ID, Node(s.tvSympt, "Sympt" & x.S4.ID).Parent.Name)
+
+        User.Ui(Sub() m.RefreshTreeView())
+        Assert.Equal("Copy/Copy", Drop(Node(s.tvSympt, "Sympt" & x.S2.ID), m.tvMed, "Med" & x.A.ID))
+        Assert.True(User.Ui(Function() x.S2.GetSymptomeOFMedikamentRows().Any(Function(r) r.MedikamentID = x.A.ID)))
+    End Sub
+
+    ' What a drop in the symptom window does, by source and target: nothing on the own body part,
+    ' a symptom on the leading symptom folder becomes the leading symptom "body part: text", a
+    ' leading symptom on the symptom folder a symptom without body part, a leading symptom on its
+    ' own folder nothing, a symptom on a symptom moves to that one's body part, a symptom of a
+    ' remedy from the main window nothing.
+    <Fact>
+    Public Sub DropRulesOfTheSymptomWindow()
+        Dim x = ThreeRemedies()
+        Dim s = OpenSymptoms()
+        Dim tv = s.tvSympt
+        Dim db = User.Main().lclsDBRep
+        Assert.Equal("None/None", Drop(Node(tv, "Sympt" & x.S1.ID), tv, "KT" & x.K1.ID))
+        Assert.Equal("Copy/Copy", Drop(Node(tv, "Sympt" & x.S2.ID), tv, "Leitsymptome"))
+        Assert.Single(User.Ui(Function() db.Leitsymptome.Select("Name = 'Kopf" & x.T & ": Schwindel" & x.T & "'")))
+        Assert.Equal("Copy/Copy", Drop(Node(tv, "LS" & x.L1.ID), tv, "Symptome"))
+        Dim fromLS = User.Ui(Function() db.Symptome.Select("Text = 'Unruhe" & x.T & "'").Cast(Of dsRep.SymptomeRow).Single())
+        Assert.True(User.Ui(Function() fromLS.IsKoerperTeilIDNull))
+        Assert.Equal("undefMed", Node(tv, "Sympt" & User.Ui(Function() fromLS.ID)).Parent.Name)
+        Assert.Equal("None/None", Drop(Node(tv, "LS" & x.L1.ID), tv, "Leitsymptome"))
+        Assert.Equal("Move/Move", Drop(Node(tv, "Sympt" & x.S3.ID), tv, "Sympt" & x.S1.ID))
+        Assert.Equal(x.K1.ID, User.Ui(Function() x.S3.KoerperTeilID))
+
+        Dim m = User.Main()
+        User.Ui(Sub() m.RefreshTreeView())
+        Dim remedySymptom = User.Ui(Function()
+                                        Dim n = m.tvMed.Nodes.Find("Med" & x.C.ID, True)(0)
+                                        n.ExpandAll()
+                                        Dim all As New List(Of TreeNode) From {n}
+                                        Dim i = 0
+                                        Do While i < all.Count
+                                            all.AddRange(all(i).Nodes.Cast(Of TreeNode))
+                                            i += 1
+                                        Loop
+                                        Return all.FirstOrDefault(Function(c) c.Name.StartsWith("Med" & x.C.ID & "Sympt" & x.S2.ID & "SOM"))
+                                    End Function)
+        Assert.NotNull(remedySymptom)
+        Assert.Equal("None/None", Drop(remedySymptom, tv, "KT" & x.K2.ID))
+    End Sub
 End Class
