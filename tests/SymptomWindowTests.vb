@@ -161,6 +161,7 @@ Public Class SymptomWindowTests
                   End Function, "new leading symptom")
         Dim lsKey = "LS" & User.Ui(Function() newLS.ID)
         Assert.Equal("Leitsymptome", Node(tv, lsKey).Parent.Name)
+        Assert.True(User.Ui(Function() s.Enabled AndAlso User.Main().Enabled), "the windows can be used again")
 
         ' Hinzufügen on a body part: frmAddSympt, a new symptom of that body part.
         Pick(tv, "KT" & x.K1.ID)
@@ -462,7 +463,15 @@ Public Class SymptomWindowTests
     Public Sub SearchAndReplaceRulesWholeWordCaseSteppingEqualTextsAndBadRegex()
         Dim x = ThreeRemedies()
         Dim s = OpenSymptoms()
+        ' Search and replace once, then Symptome suchen cancelled: both windows can be used again.
+        User.Click(OpenSearchReplace(s), "Schließen")
+        Click(s.mnuQuerySympt)
+        WaitUntil(Function() Application.OpenForms.OfType(Of frmSearch).Any(Function(f) f.Visible AndAlso f.Enabled), "frmSearch")
+        User.Click(Application.OpenForms.OfType(Of frmSearch).First(), "Cancel")
+        WaitUntil(Function() Not Application.OpenForms.OfType(Of frmSearch).Any(Function(f) f.Visible), "search cancelled")
+        Assert.True(User.Ui(Function() s.Enabled AndAlso User.Main().Enabled), "the windows can be used again")
         Dim sr = OpenSearchReplace(s)
+        Assert.True(User.Ui(Function() sr.Enabled))
         Dim hits = Function(search As String, wholeWord As Boolean, matchCase As Boolean) As String
                        SearchReplaceOptions(sr, search, "X", wholeWord:=wholeWord, matchCase:=matchCase)
                        User.Click(sr, "Suchen")
