@@ -99,6 +99,11 @@ Friend Class frmAddSympt
         ' ShowDialog returns when btnOK or btnCancel hides the form, and ex then tells which one
         ' it was.
         ShowDialog()
+        ' The dialog ends by hiding itself. Mono enables the windows a dialog disabled only when
+        ' it closes, so they are enabled here.
+        For Each frm As Form In Application.OpenForms
+            frm.Enabled = True
+        Next
 
 
         If ex = "OK" Then
@@ -206,6 +211,11 @@ Friend Class frmAddSympt
         blnReFresh = False
 
         ShowDialog()
+        ' The dialog ends by hiding itself. Mono enables the windows a dialog disabled only when
+        ' it closes, so they are enabled here.
+        For Each frm As Form In Application.OpenForms
+            frm.Enabled = True
+        Next
 
         If ex = "OK" Then
             KTRow = CheckKoerperTeile(True)

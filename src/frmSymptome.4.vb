@@ -204,10 +204,6 @@ ErrHandler:
                 drLs = _frmAddLS.AddLS(stMessage)
                 addNewLsNode(drLs)
         End Select
-        ' Under Mono a dialog closed by Hide leaves the windows it disabled disabled; as in
-        ' initTreeview they are enabled again.
-        Me.Enabled = True
-        Me.mfrmMain.Enabled = True
         Exit Sub
 ErrHandler:
         Dim stErr As String = "Status: " & gStatus & vbCrLf _

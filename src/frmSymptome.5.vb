@@ -482,9 +482,11 @@ ErrHandler:
         gStatus = "frmSymptome.mnuQuerySympt_Click Start"
 
         _frmSearch.ShowDialog()
-        ' Under Mono a dialog closed by Hide leaves the windows it disabled disabled.
-        Me.Enabled = True
-        Me.mfrmMain.Enabled = True
+        ' frmSearch ends by hiding itself. Mono enables the windows a dialog disabled only when it
+        ' closes, so they are enabled here.
+        For Each frm As Form In Application.OpenForms
+            frm.Enabled = True
+        Next
         Exit Sub
 ErrHandler:
         Dim sText As String = "Status: " & gStatus & vbNewLine & "Fehler in frmSymptome.mnuQuerySympt_Click" & vbNewLine & MakeErrText(Err())

@@ -18,8 +18,6 @@ Partial Friend Class frmSymptome
                 RefreshTreeview()
             End If
         End If
-        ' A dialog closed by Hide under Mono leaves this window disabled if it was loaded.
-        _frmSRLSS.Enabled = True
         _frmSRLSS.Show()
         _frmSRLSS.BringToFront()
         Exit Sub
