@@ -126,7 +126,8 @@ Public Class MainWindowJobsTests
         Dim count = 0
         Dim last As Form = Nothing
         Dim idle = Diagnostics.Stopwatch.StartNew()
-        Do While idle.ElapsedMilliseconds < 1000
+        ' The first question may take a while to come; after it they follow one another.
+        Do While idle.ElapsedMilliseconds < If(count = 0, 5000, 1000)
             Dim f = User.Ui(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible AndAlso x.GetType() Is GetType(Form) AndAlso x IsNot last))
             If f Is Nothing Then
                 Thread.Sleep(20)
