@@ -7,6 +7,19 @@ Imports System.Data.SQLite
 ''' A and B share S1 and L1, B and C share S2; S3 ("S1 text" + " stechend") belongs to C, S4 to A.
 ''' </summary>
 Public Class SymptomWindowTests
+    Implements IDisposable
+
+    ' After each test the user lets the pointer rest until a drag's hover timer has opened its node,
+    ' saves the database (Datei › Datenbank speichern) and switches the query mode off, so no other
+    ' test meets a ticking timer, pending changes or check boxes.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Dim m = User.Main()
+        WaitUntil(Function() Not m.lfrmSymptome.Timer2.Enabled, "the drag's hover timer")
+        User.Ui(Sub()
+                    m.mnuSaveDB.PerformClick()
+                    If m.lfrmSymptome.mnuQueryOn.Checked Then m.lfrmSymptome.mnuQueryOn.PerformClick()
+                End Sub)
+    End Sub
 
     Private Class Remedies
         Friend T As String
@@ -129,7 +142,8 @@ Public Class SymptomWindowTests
         Return text
     End Function
 
-    ' The user edits the label of a node (umbenennen, typing, Enter).
+    ' The user edits the label of a node: umbenennen opens the tree's edit box (Mono's
+    ' edit_text_box), the new text is typed, and the edit ends as Enter ends it.
     Private Shared Sub Rename(ByVal s As frmSymptome, ByVal n As TreeNode, ByVal text As String)
         Pick(s.tvSympt, n.Name)
         User.Ui(Sub()
@@ -201,8 +215,9 @@ Public Class SymptomWindowTests
         Dim k2Key = "KT" & x.K2.ID
         Pick(tv, k2Key)
         Click(s.mnuDelete)
-        Answer("Yes")
-        Answer("Yes")
+        Assert.Equal("KoerperTeil Haut" & x.T & " auf undefiniert setzen?", Answer("Yes"))
+        ' The main window, told of the blank name, asks once more before it deletes the row.
+        Assert.Equal("Möchten Sie KoerperTeil Haut" & x.T & " wirklich auf undefiniert setzen?", Answer("Yes"))
         WaitUntil(Function() Gone(x.K2), "body part deleted")
         Assert.True(User.Ui(Function() x.S4.IsKoerperTeilIDNull))
         Assert.Equal("undefMed", Node(tv, "Sympt" & x.S4.ID).Parent.Name)
