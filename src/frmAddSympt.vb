@@ -218,6 +218,9 @@ Friend Class frmAddSympt
         Next
 
         If ex = "OK" Then
+            ' The typed symptom is read before the body part is checked: a new body part joins
+            ' the combo's list, and the symptom list that follows it is filled anew.
+            Dim strSymptom As String = lstSymptome.Text.Trim
             KTRow = CheckKoerperTeile(True)
             Dim intKTID As Integer
             If IsNothing(KTRow) Then
@@ -231,9 +234,8 @@ Friend Class frmAddSympt
             Else
                 strKT = KTRow.Name
             End If
-            Dim qry, strSymptom As String
+            Dim qry As String
 
-            strSymptom = lstSymptome.Text.Trim
             If strSymptom <> "" Then
                 qry = "Text = '" & MakeFitForQuery(strSymptom, False) & "'"
                 ' An empty body part name means the symptom has no body part, so it is matched

@@ -588,4 +588,24 @@ Public Class SymptomWindowTests
         Assert.NotNull(remedySymptom)
         Assert.Equal("None/None", Drop(remedySymptom, tv, "KT" & x.K2.ID))
     End Sub
+
+    ' A symptom added with a body part typed anew keeps the typed text: the new body part joins the
+    ' list of body parts, and the symptom list that follows that list must not change what was typed.
+    <Fact>
+    Public Sub SymptomAddedWithANewBodyPartKeepsItsText()
+        Dim x = ThreeRemedies()
+        Dim s = OpenSymptoms()
+        Dim db = User.Main().lclsDBRep
+        Pick(s.tvSympt, "KT" & x.K2.ID)
+        Click(s.mnuAdd)
+        Dim f = CType(User.WaitFor("frmAddSympt"), frmAddSympt)
+        User.Ui(Sub()
+                    f.cbKoerperTeile.Text = "Hals" & x.T
+                    f.lstSymptome.Text = "Kratzen" & x.T
+                End Sub)
+        User.Click(f, "OK")
+        WaitUntil(Function() db.KoerperTeile.Select("Name = 'Hals" & x.T & "'").Length = 1, "new body part")
+        Dim kt = User.Ui(Function() db.KoerperTeile.Select("Name = 'Hals" & x.T & "'").Cast(Of dsRep.KoerperTeileRow).Single())
+        Assert.Equal({"Kratzen" & x.T}, User.Ui(Function() kt.GetSymptomeRows().Select(Function(r) r.Text).ToArray()))
+    End Sub
 End Class
