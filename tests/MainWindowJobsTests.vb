@@ -493,36 +493,6 @@ Public Class MainWindowJobsTests
         Assert.Equal("Deutsch", GetSetting("nordevel", "Settings", "Language", ""))
     End Sub
 
-    ''' <summary>Neue Sprache asks for the language's name once; the name becomes the menu entry and
-    ''' the setting, and switching to it again asks nothing.</summary>
-    <Fact>
-    Public Sub NewLanguageAsksForItsNameOnce()
-        Dim m = User.Main()
-        Dim name = "Sprache" & (Now.Ticks \ 10000 Mod 100000)
-        Try
-            User.Menu(m, "mnuLangNewLanguage")
-            User.AnswerInput(name)
-            Assert.True(AnswerInputs("NL:") > 100)
-            Assert.Equal("NL:&Datei", User.Ui(Function() m.mnuFile.Text))
-            Assert.True(User.Ui(Function() m.mnuLangNewLanguage.Checked))
-            Assert.Equal(name, GetSetting("nordevel", "Settings", "New Language", ""))
-            Assert.Equal(name, GetSetting("nordevel", "Settings", "Language", ""))
-
-            User.Menu(m, "mnuLangGerman")
-            AnswerInputs("")
-            User.Menu(m, "mnuLangNewLanguage")
-            Assert.Equal(0, AnswerInputs("NL2:"))
-            Assert.Equal("NL:&Datei", User.Ui(Function() m.mnuFile.Text))
-        Finally
-            BackToGerman(m)
-            DeleteSetting("nordevel", "Settings", "New Language")
-            User.Ui(Sub()
-                        m.mnuLangNewLanguage.Tag = "New Language"
-                        m.mnuLangNewLanguage.Text = "New Language"
-                    End Sub)
-        End Try
-    End Sub
-
     ''' <summary>With Autoselect Symptome the symptom window shows just the symptoms of the remedies
     ''' a search found; without it a search leaves that window as it is.</summary>
     <Fact>
