@@ -144,11 +144,7 @@ Friend Class frmAddLS
         lstLs.Text = ""
         modeSelect = False
         Me.ShowDialog()
-        ' The dialog ends by hiding itself. Mono enables the windows a dialog disabled only when
-        ' it closes, so they are enabled here.
-        For Each frm As Form In Application.OpenForms
-            frm.Enabled = True
-        Next
+        EnableForms() ' the dialog ends by hiding itself
         lstLs.Text = Trim(lstLs.Text)
         If lstLs.Text <> "" And ex = "OK" Then
             If lstLs.SelectedIndex > -1 Then
@@ -195,11 +191,7 @@ Friend Class frmAddLS
         lstLs.Text = ""
         modeSelect = True
         Me.ShowDialog()
-        ' The dialog ends by hiding itself. Mono enables the windows a dialog disabled only when
-        ' it closes, so they are enabled here.
-        For Each frm As Form In Application.OpenForms
-            frm.Enabled = True
-        Next
+        EnableForms() ' the dialog ends by hiding itself
         lstLs.Text = Trim(lstLs.Text)
         ' When the text is empty or OK was not chosen, LSRow is not assigned, so the caller's
         ' value stays as it was.

@@ -99,11 +99,7 @@ Friend Class frmAddSympt
         ' ShowDialog returns when btnOK or btnCancel hides the form, and ex then tells which one
         ' it was.
         ShowDialog()
-        ' The dialog ends by hiding itself. Mono enables the windows a dialog disabled only when
-        ' it closes, so they are enabled here.
-        For Each frm As Form In Application.OpenForms
-            frm.Enabled = True
-        Next
+        EnableForms() ' the dialog ends by hiding itself
 
 
         If ex = "OK" Then
@@ -211,11 +207,7 @@ Friend Class frmAddSympt
         blnReFresh = False
 
         ShowDialog()
-        ' The dialog ends by hiding itself. Mono enables the windows a dialog disabled only when
-        ' it closes, so they are enabled here.
-        For Each frm As Form In Application.OpenForms
-            frm.Enabled = True
-        Next
+        EnableForms() ' the dialog ends by hiding itself
 
         If ex = "OK" Then
             ' The typed symptom is read before the body part is checked: a new body part joins

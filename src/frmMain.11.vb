@@ -133,15 +133,6 @@ Partial Friend Class frmMain
         Return CType(Node.Tag, dsRep.MedikamenteRow)
     End Function
 
-    ''' <summary>
-    ''' The add and edit dialogs end by hiding themselves. Mono enables the windows a dialog
-    ''' disabled only when it closes, so they are enabled here, as initTreeviewT does for its own.
-    ''' </summary>
-    Private Sub EnableForms()
-        For Each frm As Form In Application.OpenForms
-            frm.Enabled = True
-        Next
-    End Sub
 
     Private Sub mnuAdd_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAdd.Click, mnuC_add.Click
         On Error GoTo ErrHandler
@@ -175,7 +166,6 @@ Partial Friend Class frmMain
             Case Else
                 Err.Raise(ErrfrmMain_mnuAdd_ClickElse, "frmMain.mnuAdd_Click", GetLang("AddNotPossible", "Hier kann nichts hinzugefügt werden!", "general"))
         End Select
-        EnableForms()
         Exit Sub
 ErrHandler:
         Dim stErr As String = "Status: " & gStatus & vbCrLf & "Fehler in frmMain.mnuAdd_Click" & vbCrLf & MakeErrText(Err)

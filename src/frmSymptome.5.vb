@@ -482,11 +482,7 @@ ErrHandler:
         gStatus = "frmSymptome.mnuQuerySympt_Click Start"
 
         _frmSearch.ShowDialog()
-        ' frmSearch ends by hiding itself. Mono enables the windows a dialog disabled only when it
-        ' closes, so they are enabled here.
-        For Each frm As Form In Application.OpenForms
-            frm.Enabled = True
-        Next
+        EnableForms() ' the dialog ends by hiding itself
         Exit Sub
 ErrHandler:
         Dim sText As String = "Status: " & gStatus & vbNewLine & "Fehler in frmSymptome.mnuQuerySympt_Click" & vbNewLine & MakeErrText(Err())

@@ -690,6 +690,16 @@ ErrHandler:
         body = KoerperTeil
     End Enum
 
+    ''' <summary>
+    ''' The add and edit dialogs end by hiding themselves. Mono enables the windows a dialog
+    ''' disabled only when it closes, so they are enabled here, as initTreeviewT does for its own.
+    ''' </summary>
+    Friend Sub EnableForms()
+        For Each frm As Form In Application.OpenForms
+            frm.Enabled = True
+        Next
+    End Sub
+
     Public Function GetPlatformType() As PlatFormTypes
 
 
