@@ -516,6 +516,8 @@ ErrHandler:
             ' DataView.Find searches on the current sort key, so the view is sorted by ID just
             ' long enough to look for the placeholder row with ID 0.
             idx = dvKoerperTeile.Find(0)
+            ' The row is taken while the view is still sorted by ID; idx counts in that order.
+            If idx >= 0 Then dummyDRV = dvKoerperTeile(idx)
             dvKoerperTeile.Sort = "Name ASC"
             dvKoerperTeile.BeginInit()
 
@@ -524,10 +526,10 @@ ErrHandler:
                 ' named strUndefined.
                 idx = dvKoerperTeile.Find(strUndefined)
             Else
-                If Not CStr(dvKoerperTeile(idx)("Name")) = strUndefined Then
+                If Not CStr(dummyDRV("Name")) = strUndefined Then
                     ' The row with ID 0 is always shown as strUndefined, and its name in the table
                     ' is overwritten if it differs.
-                    dvKoerperTeile(idx)("Name") = strUndefined
+                    dummyDRV("Name") = strUndefined
                 End If
             End If
 
