@@ -425,6 +425,10 @@ Public Class ImportTests
         Dim deadline = Now.AddSeconds(20)
         Do While User.Ui(Function() f.Visible AndAlso Not f.IsDisposed AndAlso (text Is Nothing OrElse MessageOf(f) = text))
             If Now > deadline Then Throw New TimeoutException(f.GetType().Name & " stayed open: " & User.Ui(Function() String.Join(", ", Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible).Select(Function(x) x.GetType().Name & "/" & x.Text & "/" & MessageOf(x) & "/" & String.Join("+", x.Controls.OfType(Of Button)().Select(Function(b) b.Text & ":" & b.Enabled))))))
+            ' Mono's file dialog now and then fails to paint (GDI+ GenericError); the program's
+            ' error box offers Ignore, which a user clicks to go on.
+            Dim box = User.Ui(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible AndAlso x.GetType().Name = "MessageBoxForm" AndAlso x.Text = "Error!" AndAlso MessageOf(x).Contains("GDI+")))
+            If box IsNot Nothing Then User.Click(box, "Ignore")
             Thread.Sleep(50)
         Loop
     End Sub
