@@ -436,14 +436,21 @@ Public Class ImportTests
     ''' <summary>Answers Mono's open/save file dialog with a full path.</summary>
     Private Shared Sub AnswerFileDialog(ByVal file As String, Optional ByVal confirmCreate As Boolean = False)
         Dim f = User.WaitFor("DialogForm")
-        Dim button = User.Ui(Function()
-                                 f.Controls.OfType(Of ComboBox)().Single(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
-                                 Return f.Controls.OfType(Of Button)().Single(Function(b) b.Visible AndAlso (b.Text = "Open" OrElse b.Text = "Save")).Text
-                             End Function)
-        User.Click(f, button)
-        ' The save dialog asks before it creates a new file.
-        If confirmCreate Then Assert.Contains("create", Press("MessageBoxForm", "OK"))
-        WaitClosed(f)
+        ' A click lost to a failed paint (see WaitClosed) is given again, as a user clicks again.
+        For attempt = 1 To 3
+            Dim button = User.Ui(Function()
+                                     f.Controls.OfType(Of ComboBox)().Single(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                                     Return f.Controls.OfType(Of Button)().Single(Function(b) b.Visible AndAlso (b.Text = "Open" OrElse b.Text = "Save")).Text
+                                 End Function)
+            User.Click(f, button)
+            ' The save dialog asks before it creates a new file.
+            If confirmCreate Then Assert.Contains("create", Press("MessageBoxForm", "OK"))
+            Try
+                WaitClosed(f)
+                Exit For
+            Catch ex As TimeoutException When attempt < 3
+            End Try
+        Next
     End Sub
 
 #End Region
