@@ -538,6 +538,7 @@ ErrHandler:
 
                 dummyDRV.Item("Name") = strUndefined
                 dummyDRV.Item("ID") = 0
+                dummyDRV.EndEdit()
             End If
             dvKoerperTeile.EndInit()
             cbKoerperTeile.ValueMember = "ID"

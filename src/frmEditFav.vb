@@ -26,10 +26,13 @@ Friend Class frmEditFav
             Dim sName As String
             sName = InputBox(GetLang("NewName", "Neuer Name", "general"), mclsMenu.Caption, mclsMenu.Caption)
 
-            mclsMenu.Caption = sName
-            ' The parentheses pass FolderRow by value, so a ByRef parameter cannot reassign the
-            ' menu's row.
-            _clsdbRep.UpdateFolder((mclsMenu.FolderRow), sName)
+            ' InputBox returns "" on Cancel, so cancelling keeps the old name.
+            If sName <> "" Then
+                mclsMenu.Caption = sName
+                ' The parentheses pass FolderRow by value, so a ByRef parameter cannot reassign the
+                ' menu's row.
+                _clsdbRep.UpdateFolder((mclsMenu.FolderRow), sName)
+            End If
         Else
             MsgBox(GetLang("MedCanBeRenamedOnlyInTreeview", "Medikament kann nur im Treeview umbenannt werden!", "general"))
         End If
@@ -65,6 +68,7 @@ Friend Class frmEditFav
         End If
         Me.Text = m.Caption
         Me.ShowDialog()
+        EnableForms() ' the dialog ends by hiding itself
 
     End Sub
 

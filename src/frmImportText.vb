@@ -720,9 +720,9 @@ MedLoop:
 
     Private Sub mnuAutoLS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAutoLS.Click
         Dim lregex As System.Text.RegularExpressions.Regex
-        ' Marks the first selected line and every later line that ends in a carriage return. Blank
-        ' lines and a last line without a line break stay unmarked.
-        lregex = New System.Text.RegularExpressions.Regex("\n(.+?\r)")
+        ' Marks the first selected line and every later line that ends in a line break (LF or
+        ' CRLF). Blank lines and a last line without a line break stay unmarked.
+        lregex = New System.Text.RegularExpressions.Regex("\n([^\r\n]+)(?=[\r\n])")
         txtImport.SelectedText = "***" & lregex.Replace(txtImport.SelectedText, vbLf & "***$1")
     End Sub
 
@@ -730,7 +730,7 @@ MedLoop:
         Dim lregex As System.Text.RegularExpressions.Regex
 
         ' Same rule as mnuAutoLS_Click, with a single asterisk for symptoms.
-        lregex = New System.Text.RegularExpressions.Regex("\n(.+?\r)")
+        lregex = New System.Text.RegularExpressions.Regex("\n([^\r\n]+)(?=[\r\n])")
         txtImport.SelectedText = "*" & lregex.Replace(txtImport.SelectedText, vbLf & "*$1")
     End Sub
 

@@ -12,16 +12,22 @@ Friend Class frmInfo
     ''' InitLang, so Load does not call it again.
     ''' </summary>
     Friend blnDontCallInitlang As Boolean
+    ''' <summary>
+    ''' True once this instance is translated; translating its texts again would store them as
+    ''' the German ones.
+    ''' </summary>
+    Private blnTranslated As Boolean
 
     Friend Sub InitLang()
         ' Name and version are not translated; the label is emptied so InitLang passes it over.
         lblVersion.Text = ""
         Call modGlobal.InitLang(Me, 0)
         lblVersion.Text = "Nordevel.Net.T" & vbNewLine & "Version " & APPVersion()
+        blnTranslated = True
     End Sub
 
     Private Sub frmInfo_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        If Not blnDontCallInitlang Then InitLang()
+        If Not blnDontCallInitlang And Not blnTranslated Then InitLang()
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click

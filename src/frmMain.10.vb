@@ -254,6 +254,8 @@ Partial Friend Class frmMain
     End Sub
 
     Private Sub mnuPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPrint.Click
+        ' Mono's print dialog and preview each leave their own controller on PrintDocument1.
+        PrintDocument1.PrintController = New Printing.StandardPrintController()
         If PrintDialog1.ShowDialog() = DialogResult.OK Then
 
             PrintDocument1.Print()
@@ -292,6 +294,7 @@ Partial Friend Class frmMain
     End Sub
 
     Private Sub mnuPagePreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPagePreview.Click
+        PrintDocument1.PrintController = New Printing.StandardPrintController()
         If Not PrintPreviewDialog1.Visible Then PrintPreviewDialog1.ShowDialog()
     End Sub
 
@@ -409,11 +412,14 @@ Partial Friend Class frmMain
 
                 With lMainForm
                     ' ParentFrmMain is set before the database is opened and the window
-                    ' initialised. Number is the collection count after Add, so the first child is
-                    ' 1.
+                    ' initialised. Number is one more than the highest number of an open window, so
+                    ' the first child is 1 and no two open windows share one.
                     .ParentFrmMain = Me
                     .OpenDatabase(cdlg1Open.FileName)
-                    .Number = FrmsMain.Count
+                    .Number = 1
+                    For Each lfrmMain As frmMain In FrmsMain
+                        If lfrmMain IsNot lMainForm AndAlso lfrmMain.Number >= .Number Then .Number = lfrmMain.Number + 1
+                    Next
                     .initialize()
                     .BringToFront()
                     .InitLang()

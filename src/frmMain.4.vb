@@ -230,11 +230,13 @@ ErrHandler:
 
 
         _frmSearch2.ShowDialog()
+        EnableForms()
     End Sub
     Public Sub mnuSearchText_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuSearchText.Click
         On Error GoTo ErrHandler
         gStatus = "frmMain.mnuSearchText_Click Start"
         _frmSearchText.Search()
+        EnableForms()
         Exit Sub
 ErrHandler: 
     Dim strAll, s As String

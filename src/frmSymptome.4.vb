@@ -521,6 +521,8 @@ ErrHandler:
                         DeleteLeitSymptom(CType(mSelNode.Tag, dsRep.LeitsymptomeRow))
                     End If
             End Select
+            ' A deleted node has left the tree and is no longer the selection.
+            If mSelNode.TreeView Is Nothing Then mSelNode = Nothing
 
         End If
 

@@ -133,6 +133,8 @@ Public Class frmTerm
             If Not (Me.drMeaning Is Nothing OrElse (Me.drMeaning.RowState And DataRowState.Deleted) = DataRowState.Deleted OrElse (Me.drMeaning.RowState And DataRowState.Detached) = DataRowState.Detached) AndAlso Me.drMeaning.Text = txtBed.Text Then
                 _changed = False
             End If
+        Else
+            Me.btnAddMeaning.Enabled = False
         End If
 
     End Sub
