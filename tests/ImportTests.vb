@@ -263,10 +263,11 @@ Public Class ImportTests
         User.Ui(Sub() f.txtImport.Select(f.txtImport.TextLength, 0))
         Click(f.mnuBInsert)
         Assert.Equal("a" & vbCrLf & "b" & vbCrLf & "a" & vbCrLf & "b" & vbCrLf, User.Ui(Function() f.txtImport.Text))
-        User.Ui(Sub() f.txtImport.Text = "a" & vbCrLf & "b" & vbCrLf)
+        ' Linux line ends, as typed under Mono.
+        User.Ui(Sub() f.txtImport.Text = "a" & vbLf & "b" & vbLf)
         Click(f.mnuBSelAll)
         Click(f.mnuAutoSympt)
-        Assert.Equal("*a" & vbCrLf & "*b" & vbCrLf, User.Ui(Function() f.txtImport.Text))
+        Assert.Equal("*a" & vbLf & "*b" & vbLf, User.Ui(Function() f.txtImport.Text))
 
         ' A plain text file: opened, edited, saved back; then saved under another name.
         Dim file = Path.Combine(Path.GetTempPath(), "EditText" & id & ".txt")

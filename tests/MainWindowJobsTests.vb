@@ -175,6 +175,9 @@ Public Class MainWindowJobsTests
             User.Click(f, "hinzufügen")
         Next
         Assert.Equal(2, User.Ui(Function() f.cbMeanings.Items.Count))
+        ' An emptied meaning box can't be added.
+        User.Ui(Sub() f.txtBed.Text = "")
+        Assert.False(User.Ui(Function() f.btnAddMeaning.Enabled))
         User.Click(f, "OK")
         User.Ui(Sub() m.mnuSaveDB.PerformClick())
 
@@ -288,6 +291,14 @@ Public Class MainWindowJobsTests
         RightClick(folder.DropDownItems(3))
         User.Click(User.WaitFor("frmEditFav"), "entfernen")
         Assert.Equal({"hinzufügen", "Ordner hinzufügen", ""}, Items(folder))
+        User.Idle()
+        Assert.True(User.Ui(Function() m.Enabled), "the window can be used again")
+        ' Cancel in the name box keeps the folder's name.
+        User.Ui(Sub() favs.ShowDropDown())
+        RightClick(folder)
+        User.Click(User.WaitFor("frmEditFav"), "umbenennen")
+        User.AnswerInput(Nothing)
+        Assert.Equal(r.T & "Ordner", User.Ui(Function() folder.Text))
         User.Ui(Sub() favs.ShowDropDown())
         RightClick(folder)
         User.Click(User.WaitFor("frmEditFav"), "umbenennen")
@@ -335,6 +346,8 @@ Public Class MainWindowJobsTests
             Assert.Equal(Names(r, r.Alpha, r.Beta), Shown(m))
             Assert.Contains("Keine passenden Medikamente", TextSearch(m, r.T & "nichts"))
             Assert.Equal(Names(r, r.Alpha, r.Beta), Shown(m))
+            User.Idle()
+            Assert.True(User.Ui(Function() m.Enabled), "Abbrechen leaves the window usable")
             Assert.Contains("2 Medikamente wurden gefunden", TextSearch(m, r.T & "puls", symptoms:=True, wholeWord:=True))
             Assert.Equal(Names(r, r.Alpha, r.Gamma), Shown(m))
         Finally

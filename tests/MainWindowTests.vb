@@ -206,10 +206,8 @@ Public Class MainWindowTests
         Pick(m.tvMed, SymptomKey(m, medID, "S" & u), MouseButtons.Right)
         Click(m.mnuC_add)
         s = User.WaitFor("frmAddSympt")
-        User.Ui(Sub()
-                    CType(s, frmAddSympt).cbKoerperTeile.Text = "KT" & u
-                    CType(s, frmAddSympt).lstSymptome.Text = "T" & u
-                End Sub)
+        Assert.Equal("KT" & u, User.Ui(Function() CType(s, frmAddSympt).cbKoerperTeile.Text))
+        User.Ui(Sub() CType(s, frmAddSympt).lstSymptome.Text = "T" & u)
         User.Click(s, "OK")
         WaitUntil(Function() m.tvMed.Nodes.Find(SymptomKey(m, medID, "S" & u), True)(0).Parent.Nodes.Count = 2)
         Assert.True(User.Ui(Function() m.Enabled))
@@ -384,9 +382,13 @@ Public Class MainWindowTests
         ' Fenster › Alle schließen closes every other window.
         Dim w1 = OpenWindow(m, NewDatabase())
         Dim w2 = OpenWindow(m, NewDatabase())
-        Assert.Equal(2, WindowItems(m).Length)
+        ' A window opened after one was closed gets a number no open window has.
+        Click(w1.mnuCloseWindow)
+        WaitUntil(Function() w1.IsDisposed OrElse Not w1.Visible)
+        Dim w3 = OpenWindow(m, NewDatabase())
+        Assert.Equal(2, WindowItems(m).Distinct().Count())
         Click(m.mnuCloseAllInstances)
-        WaitUntil(Function() w1.IsDisposed AndAlso w2.IsDisposed)
+        WaitUntil(Function() w2.IsDisposed AndAlso w3.IsDisposed)
         Assert.Empty(WindowItems(m))
         Assert.True(User.Ui(Function() m.Visible AndAlso m.Enabled))
     End Sub

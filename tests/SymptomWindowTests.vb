@@ -206,6 +206,10 @@ Public Class SymptomWindowTests
         Click(s.mnuDelete)
         Assert.Equal("Symptom Druckgefuehl" & x.T & " löschen?", Answer("Yes"))
         WaitUntil(Function() Gone(newS) AndAlso tv.Nodes.Find(sKey, True).Length = 0, "symptom deleted")
+        ' The deleted node is no longer the selection: Löschen again asks nothing.
+        Click(s.mnuDelete)
+        User.Idle()
+        Assert.False(User.Ui(Function() Application.OpenForms.Cast(Of Form).Any(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm")))
 
         Pick(tv, lsKey)
         Click(s.mnuDelete)
