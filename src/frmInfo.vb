@@ -9,12 +9,12 @@ Friend Class frmInfo
     Friend _frmMain As frmMain
     ''' <summary>
     ''' True while frmMain_Load shows the dialog at the start; frmMain has then already called
-    ''' InitLang, so Load does not call it again.
+    ''' InitLang, which blnTranslated records, so Load does not call it again.
     ''' </summary>
     Friend blnDontCallInitlang As Boolean
     ''' <summary>
     ''' True once this instance is translated; translating its texts again would store them as
-    ''' the German ones.
+    ''' the German ones, so Load translates only an instance that is not yet.
     ''' </summary>
     Private blnTranslated As Boolean
 
@@ -27,7 +27,7 @@ Friend Class frmInfo
     End Sub
 
     Private Sub frmInfo_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        If Not blnDontCallInitlang And Not blnTranslated Then InitLang()
+        If Not blnTranslated Then InitLang()
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click

@@ -37,10 +37,7 @@ Friend Class frmSRLSS
 		' For "Deutsch" the base file names are used. Any other language is inserted into the
 		' name: "English" gives Nordevel.Net.T.English.chm and RegexSyntaxEnglish.xml.
 		Me.Help.HelpNamespace = "Nordevel.Net.T." & If(modGlobal.Language = "Deutsch", "", modGlobal.Language & ".") & "chm"
-		Dim sFile As String = System.IO.Path.Combine(My.Application.Info.DirectoryPath, "RegexSyntax" & If(modGlobal.Language = "Deutsch", "", modGlobal.Language) & ".xml")
-		' A language without its own file uses the base one.
-		If Not System.IO.File.Exists(sFile) Then sFile = System.IO.Path.Combine(My.Application.Info.DirectoryPath, "RegexSyntax.xml")
-		xmldoc.Load(sFile)
+		xmldoc.Load(RegexSyntaxFile())
 		nRegExMenu = xmldoc.Item("root")
 		Me.cmnuRegExSearch.Items.Clear()
 		For Each xnode In nRegExMenu.ChildNodes

@@ -76,12 +76,7 @@ Friend Class frmSRLang
         ' gives "Nordevel.Net.T.English.chm".
         Me.Help.HelpNamespace = "Nordevel.Net.T." & If(Language(True) = "Deutsch", "", Language(True) & ".") & "chm"
 
-        ' Unlike the help file there is no dot before the language name, e.g.
-        ' "RegexSyntaxEnglish.xml".
-        Dim sFile As String = System.IO.Path.Combine(My.Application.Info.DirectoryPath, "RegexSyntax" & If(Language(True) = "Deutsch", "", Language(True)) & ".xml")
-        ' A language without its own file uses the base one.
-        If Not System.IO.File.Exists(sFile) Then sFile = System.IO.Path.Combine(My.Application.Info.DirectoryPath, "RegexSyntax.xml")
-        xDOC.Load(sFile)
+        xDOC.Load(RegexSyntaxFile())
 
         ' Each child of "root" must have "character" and "description" children, otherwise Item
         ' returns Nothing and InnerText throws.

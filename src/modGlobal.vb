@@ -700,6 +700,17 @@ ErrHandler:
         Next
     End Sub
 
+    ''' <summary>
+    ''' The regex syntax file of the current language. Unlike the help file there is no dot before
+    ''' the language name: "English" gives RegexSyntaxEnglish.xml. Deutsch, and a language without
+    ''' a file of its own, use the base RegexSyntax.xml.
+    ''' </summary>
+    Friend Function RegexSyntaxFile() As String
+        Dim sFile As String = System.IO.Path.Combine(My.Application.Info.DirectoryPath, "RegexSyntax" & If(_Language = "Deutsch", "", _Language) & ".xml")
+        If System.IO.File.Exists(sFile) Then Return sFile
+        Return System.IO.Path.Combine(My.Application.Info.DirectoryPath, "RegexSyntax.xml")
+    End Function
+
     Public Function GetPlatformType() As PlatFormTypes
 
 

@@ -66,7 +66,7 @@ Public Class ImportTests
         User.Click(alert, "Abbrechen")
         Assert.Contains("abbrechen", Press("MessageBoxForm", "Yes"))
         WaitClosed(alert)
-        WaitEnabled(f)
+        WaitUntil(Function() CType(f, frmImportDB).cmdImport.Enabled)
         Assert.False(User.Ui(Function() m._clsdbRep.HasChanges()))
 
         User.Click(f, "Importieren")
@@ -161,14 +161,6 @@ Public Class ImportTests
         Assert.Equal(file, User.Ui(Function() CType(f, frmImportDB).txtFileName.Text))
         Return f
     End Function
-
-    Private Shared Sub WaitEnabled(ByVal f As Form)
-        Dim deadline = Now.AddSeconds(20)
-        Do Until User.Ui(Function() CType(f, frmImportDB).cmdImport.Enabled)
-            If Now > deadline Then Throw New TimeoutException("import did not end")
-            Thread.Sleep(100)
-        Loop
-    End Sub
 
     Private Shared Function ReadBack(ByVal m As frmMain) As clsDBRep
         Dim db As New clsDBRep(m._clsdbRep.FileName)
@@ -292,14 +284,6 @@ Public Class ImportTests
     ''' <summary>Clicks a menu item and waits until its handler has run.</summary>
     Private Shared Sub Click(ByVal item As ToolStripItem)
         User.Ui(Sub() item.PerformClick())
-    End Sub
-
-    Private Shared Sub WaitUntil(ByVal condition As Func(Of Boolean))
-        Dim deadline = Now.AddSeconds(20)
-        Do Until User.Ui(condition)
-            If Now > deadline Then Throw New TimeoutException("condition not met")
-            Thread.Sleep(100)
-        Loop
     End Sub
 
 #End Region

@@ -34,15 +34,6 @@ Public Class MainWindowTests
         Return User.SelectNode(tv, key, button)
     End Function
 
-    ''' <summary>Waits until the condition holds on the program's thread.</summary>
-    Private Shared Sub WaitUntil(ByVal f As Func(Of Boolean), Optional ByVal seconds As Integer = 20)
-        Dim deadline = Now.AddSeconds(seconds)
-        Do Until User.Ui(f)
-            If Now > deadline Then Throw New TimeoutException("Condition not met.")
-            Thread.Sleep(100)
-        Loop
-    End Sub
-
     ''' <summary>Types a path into the open file dialog and opens it.</summary>
     Private Shared Sub ChooseFile(ByVal path As String)
         Dim d = User.WaitFor("DialogForm")

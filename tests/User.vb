@@ -89,6 +89,15 @@ Friend Module User
         Loop
     End Function
 
+    ''' <summary>Waits until the condition holds on the program's thread.</summary>
+    Friend Sub WaitUntil(ByVal f As Func(Of Boolean), Optional ByVal seconds As Integer = 20)
+        Dim deadline = Now.AddSeconds(seconds)
+        Do Until Ui(f)
+            If Now > deadline Then Throw New TimeoutException("Condition not met.")
+            Thread.Sleep(100)
+        Loop
+    End Sub
+
     ''' <summary>Clicks the button with the given text on a window.</summary>
     Friend Sub Click(ByVal f As Form, ByVal text As String)
         Start(Sub() FindButton(f, text).PerformClick())
