@@ -135,6 +135,8 @@ Public Class frmTerm
             End If
         Else
             Me.btnAddMeaning.Enabled = False
+            Me.btnChangeMeaning.Enabled = False
+            _changed = False
         End If
 
     End Sub

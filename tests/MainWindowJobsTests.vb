@@ -175,9 +175,13 @@ Public Class MainWindowJobsTests
             User.Click(f, "hinzufügen")
         Next
         Assert.Equal(2, User.Ui(Function() f.cbMeanings.Items.Count))
-        ' An emptied meaning box can't be added.
-        User.Ui(Sub() f.txtBed.Text = "")
+        ' A selected meaning whose box is emptied key by key can be neither added nor changed.
+        User.Ui(Sub() f.cbMeanings.SelectedIndex = 0)
+        For Each typed In {"p", ""}
+            User.Ui(Sub() f.txtBed.Text = typed)
+        Next
         Assert.False(User.Ui(Function() f.btnAddMeaning.Enabled))
+        Assert.False(User.Ui(Function() f.btnChangeMeaning.Enabled))
         User.Click(f, "OK")
         User.Ui(Sub() m.mnuSaveDB.PerformClick())
 
