@@ -54,7 +54,9 @@ Module Tools
                 ' Each listed character gets a backslash before it, e.g. "a+b" gives "a\+b". Empty
                 ' input returns "".
                 P = InStr("~()#\/=><+-*%&|^'[]", L)
-                If P > 0 Then
+                If L = "'" Then
+                    B += "''"
+                ElseIf P > 0 Then
                     B += "\" + L
                 Else
                     B += L
