@@ -420,6 +420,9 @@ Partial Public Class clsDBRep
         Catch ex As Exception
             Throw New ApplicationException("clsDBRep.InsertFavorite " & ex.Message, ex.InnerException)
         Finally
+            If ConWasClosed Then
+                ConMed.Close()
+            End If
         End Try
     End Function
 
