@@ -60,6 +60,7 @@ Partial Public Class clsDBRep
         Dim blnclose As Boolean
         Try
             Dim da As SQLiteDataAdapter
+            Dim blnSymptRetried As Boolean
             Do
                 ' Each pass builds a new DataSet. A retry after deleteDoubleSympt would otherwise
                 ' add the same tables and relations a second time.
@@ -113,13 +114,15 @@ Partial Public Class clsDBRep
                     Dim ucSympt As New UniqueConstraint(New DataColumn() {.Columns("Text"), .Columns("KoerperTeilID")})
                     Try
                         .Constraints.Add(ucSympt)
-                        ' The loop ends only once the Symptome constraint is accepted. It has no
-                        ' retry count, so duplicates that survive deleteDoubleSympt make it
-                        ' repeat.
+                        ' The loop ends once the Symptome constraint is accepted. Only one
+                        ' cleanup is tried; duplicates that survive deleteDoubleSympt end the
+                        ' load with an error.
                         Exit Do
                     Catch ex As ArgumentException
+                        If blnSymptRetried Then Throw
                         MsgBox(GetLang("DoubleEntriesSympt", "Doppelte Einträge in Symptome!", "general"))
                         deleteDoubleSympt(Nothing)
+                        blnSymptRetried = True
                     End Try
                 End With
             Loop
@@ -382,8 +385,8 @@ Partial Public Class clsDBRep
             TAfavFolder.Connection = ConMed
             dtFavFolder = Me.FavFolder
             blnset = False
-            ' This Fill has no retry loop. After the cleanup, dtFavFolder stays empty for this
-            ' load, and blnset is always False at this point.
+            ' This Fill has no retry loop. After the cleanup, dtFavFolder is filled once more,
+            ' and blnset is always False at this point.
             Try
                 modGlobal.gStatus = "TAFavFolder.Fill"
                 TAfavFolder.Fill(dtFavFolder)
@@ -394,6 +397,7 @@ Partial Public Class clsDBRep
                     deleteDoubleFavFolder(Nothing)
                     dtFavFolder.Clear()
                     EnforceConstraints = True
+                    TAfavFolder.Fill(dtFavFolder)
                 End If
             Catch ex As SQLiteException
                 ' This error code is treated as a missing FavFolder table. The user is told, and
