@@ -83,21 +83,22 @@ Partial Public Class clsDBRep
             ' no text, a second pass with auto_break set takes every found row unfiltered. After
             ' the second pass the loop always exits.
             Do
+                ltext = 0
                 For Each rowBD As DataRow In rowsDBeutung
                     Dim myBed As dsRep.FachbegriffeRow
                     myBed = CType(rowBD, dsRep.FachbegriffeRow)
                     For Each bdRow As dsRep.BedeutungenRow In myBed.GetBedeutungenRows
-                        ' ltext sums the meaning lengths of all found rows and is not reset
-                        ' between passes. It only sets the wrap width below.
+                        ' ltext sums the meaning lengths of all found rows and is reset at the
+                        ' start of each pass. It only sets the wrap width below.
                         ltext += bdRow.Text.Length
                     Next
                     ' Without Like1, T must appear as a whole word in the stored term. With Like1,
                     ' the stored term must appear as a whole word in T. T and the term are
-                    ' inserted into the pattern as they stand.
+                    ' inserted into the pattern as literal text.
                     If Not Like1 Then
-                        regText = New System.Text.RegularExpressions.Regex(".*" + "\b" + T.Trim + "\b" + ".*", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+                        regText = New System.Text.RegularExpressions.Regex(".*" + "\b" + System.Text.RegularExpressions.Regex.Escape(T.Trim) + "\b" + ".*", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
                     Else
-                        regText = New System.Text.RegularExpressions.Regex(".*" + "\b" + myBed.Text + "\b" + ".*", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+                        regText = New System.Text.RegularExpressions.Regex(".*" + "\b" + System.Text.RegularExpressions.Regex.Escape(myBed.Text) + "\b" + ".*", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
                     End If
 
                     If Like1 AndAlso regText.IsMatch(T.Trim) Then
@@ -140,9 +141,9 @@ Partial Public Class clsDBRep
                     Exit Do
                 End If
             Loop
-            ' Only the final character of the text is removed.
+            ' Only the final line break of the text is removed.
             If T.Length > 0 Then
-                T = T.Remove(T.Length - 1)
+                T = T.Remove(T.Length - Environment.NewLine.Length)
             End If
         End If
     End Sub
@@ -182,6 +183,7 @@ Partial Public Class clsDBRep
         Catch ex As Exception
             Throw New ApplicationException("clsDBRep.getMaxKTID Error! ", ex)
         Finally
+            If myCom IsNot Nothing Then myCom.Dispose()
             If Close_con Then ConMed.Close()
             myCom = Nothing
         End Try
@@ -207,6 +209,7 @@ Partial Public Class clsDBRep
         Catch ex As Exception
             Throw New ApplicationException("clsDBRep.getMaxSymptID Error! ", ex)
         Finally
+            If myCom IsNot Nothing Then myCom.Dispose()
             If Close_con Then ConMed.Close()
             myCom = Nothing
         End Try
@@ -234,6 +237,7 @@ Partial Public Class clsDBRep
         Catch ex As Exception
             Throw New ApplicationException("clsDBRep.getMaxMedID Error! ", ex)
         Finally
+            If myCom IsNot Nothing Then myCom.Dispose()
             If Close_con Then ConMed.Close()
             myCom = Nothing
         End Try
@@ -260,6 +264,7 @@ Partial Public Class clsDBRep
         Catch ex As Exception
             Throw New ApplicationException("clsDBRep.getMaxLSID Error ", ex)
         Finally
+            If myCom IsNot Nothing Then myCom.Dispose()
             If Close_con Then ConMed.Close()
             myCom = Nothing
         End Try
@@ -287,6 +292,7 @@ Partial Public Class clsDBRep
         Catch ex As Exception
             Throw New ApplicationException("clsDBRep.getMaxLSOMID Error ", ex)
         Finally
+            If myCom IsNot Nothing Then myCom.Dispose()
             If Close_con Then ConMed.Close()
             myCom = Nothing
         End Try
@@ -313,6 +319,7 @@ Partial Public Class clsDBRep
         Catch ex As Exception
             Throw New ApplicationException("clsDBRep.getMaxSOMID Error ", ex)
         Finally
+            If myCom IsNot Nothing Then myCom.Dispose()
             If Close_con Then ConMed.Close()
             myCom = Nothing
         End Try
@@ -336,10 +343,11 @@ Partial Public Class clsDBRep
             Dim oTempValue As Object = myCom.ExecuteScalar
             getMaxFavID = If(IsDBNull(oTempValue), 1, CType(oTempValue, Integer))
         Catch ex As Exception
-            ' This wrapper keeps only the message and the inner exception, not the caught
-            ' exception itself.
-            Throw New ApplicationException("clsDBRep.getMaxFavID: " & ex.Message, ex.InnerException)
+            ' This wrapper keeps the message and the caught exception as its inner
+            ' exception.
+            Throw New ApplicationException("clsDBRep.getMaxFavID: " & ex.Message, ex)
         Finally
+            If myCom IsNot Nothing Then myCom.Dispose()
             If Close_con Then ConMed.Close()
             myCom = Nothing
         End Try
@@ -365,6 +373,7 @@ Partial Public Class clsDBRep
         Catch ex As Exception
             Throw New ApplicationException("clsDBRep.getMaxLSID Error ", ex)
         Finally
+            If myCom IsNot Nothing Then myCom.Dispose()
             If Close_con Then ConMed.Close()
             myCom = Nothing
         End Try
