@@ -536,6 +536,7 @@ Partial Public Class clsDBRep
         Catch ex As Exception
             Throw New ApplicationException("clsDBRep.GetMedikament Error! ", ex)
         Finally
+            If drMed IsNot Nothing Then drMed.Close()
             If boolWasClosed Then Me.ConMed.Close()
             sccmd = Nothing
             drMed = Nothing
@@ -564,6 +565,7 @@ Partial Public Class clsDBRep
         Catch ex As Exception
             Throw New ApplicationException("modDBFunctions.GetMedikamentName Error!", ex)
         Finally
+            If drName IsNot Nothing Then drName.Close()
             If boolWasClosed Then Me.ConMed.Close()
             sccmd = Nothing
             drName = Nothing
@@ -602,14 +604,16 @@ Partial Public Class clsDBRep
                 Me.ConMed.Open()
                 boolClosed = True
             End If
+            If Not boolClosed Then CommandBehavior = CommandBehavior And Not System.Data.CommandBehavior.CloseConnection
             gStatus = "GetReader QRY: " & qry
             cmdGR = New SQLiteCommand(qry, Me.ConMed)
             cmdGR.Transaction = dTrans
             ' The connection is not closed here. With the default CloseConnection it closes when
-            ' the caller closes the reader, so the reader must always be closed.
+            ' the caller closes the reader if it was opened here, so the reader must always be closed.
             drGR = cmdGR.ExecuteReader(CommandBehavior)
             Return drGR
         Catch ex As Exception
+            If boolClosed Then Me.ConMed.Close()
             Throw New ApplicationException("clsDBRep.GetReader: " & ex.Message, ex.InnerException)
         Finally
             cmdGR = Nothing
@@ -620,8 +624,8 @@ Partial Public Class clsDBRep
     Dim param As SQLiteParameter
     Friend Function GetReaderLSByMedID(ByVal MedID As Integer, Optional ByVal CommandBehavior As CommandBehavior = System.Data.CommandBehavior.CloseConnection) As SQLiteDataReader
         Dim drGR As SQLiteDataReader
+        Dim boolClosed As Boolean
         Try
-            Dim boolClosed As Boolean
             If (Me.ConMed.State And ConnectionState.Open) <> ConnectionState.Open Then
                 Me.ConMed.Open()
                 boolClosed = True
@@ -640,6 +644,7 @@ Partial Public Class clsDBRep
             drGR = DlgSelctCmd.ExecuteReader(CommandBehavior)
             Return drGR
         Catch ex As Exception
+            If boolClosed Then Me.ConMed.Close()
             Throw New ApplicationException("clsDBRep.GetReaderLSByMedID: " & ex.Message, ex.InnerException)
         Finally
             DlgSelctCmd = Nothing
