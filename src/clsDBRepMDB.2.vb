@@ -366,6 +366,9 @@ Partial Public Class clsDBRepMDB
         Catch ex As Exception
             Throw New ApplicationException("clsDBRep.GetMedikament Error! ", ex)
         Finally
+            If reader IsNot Nothing Then
+                reader.Close()
+            End If
             If iConOpened Then
                 ConMed.Close()
             End If
@@ -403,6 +406,9 @@ Partial Public Class clsDBRepMDB
         Catch ex As Exception
             Throw New ApplicationException("modDBFunctions.GetMedikamentName Error!", ex)
         Finally
+            If reader IsNot Nothing Then
+                reader.Close()
+            End If
             If iConOpened Then
                 ConMed.Close()
             End If
@@ -466,6 +472,9 @@ Partial Public Class clsDBRepMDB
             reader = Cmd.ExecuteReader(CommandBehavior)
             Return reader
         Catch ex As Exception
+            If iConOpened Then
+                ConMed.Close()
+            End If
             Throw New ApplicationException("clsDBRep.GetReader: " & ex.Message, ex.InnerException)
         Finally
             Cmd = Nothing
@@ -495,6 +504,9 @@ Partial Public Class clsDBRepMDB
             reader = selCmdSymptomeOFMedikamentLSbyMedID.ExecuteReader(CommandBehavior)
             Return reader
         Catch ex As Exception
+            If iConOpened Then
+                ConMed.Close()
+            End If
             Throw New ApplicationException("clsDBRep.GetReaderLSByMedID: " & ex.Message, ex.InnerException)
         Finally
             selCmdSymptomeOFMedikamentLSbyMedID = Nothing
@@ -544,10 +556,16 @@ Partial Public Class clsDBRepMDB
             para.Direction = ParameterDirection.Input
             para.Value = MedID
             ' The default behaviour here is Default, not CloseConnection. If this method opened
-            ' the connection, it stays open after the reader is closed.
+            ' the connection, CloseConnection is added so it closes with the reader.
+            If iConOpened Then
+                CommandBehavior = CommandBehavior Or System.Data.CommandBehavior.CloseConnection
+            End If
             reader = cmd.ExecuteReader(CommandBehavior)
             Return reader
         Catch ex As Exception
+            If iConOpened Then
+                ConMed.Close()
+            End If
             Throw New ApplicationException("clsDBRep.GetReaderSympt: " & ex.Message, ex.InnerException)
         Finally
             cmd = Nothing
