@@ -303,9 +303,9 @@ Partial Public Class clsDBRepMDB
             SelCmd = New OleDbCommand("Select * from Symptome where Symptome.Text = ? and symptome.KoerperTeilID = ? order by ID asc", Me.ConMed)
         End If
         SelCmd.Parameters.Add(New OleDbParameter("@Text", OleDbType.WChar, 255, ParameterDirection.Input, False, CType(0, Byte), CType(0, Byte), "Text", DataRowVersion.Current, Text))
-        ' The KTID parameter is added only when KTID is not DBNull, since the IS NULL query has a
-        ' single placeholder.
-        If IsDBNull(KTID) = False Then
+        ' The KTID parameter is added only when KTID is neither DBNull nor 0, since the IS NULL
+        ' query has a single placeholder.
+        If IsDBNull(KTID) = False AndAlso CInt(KTID) <> 0 Then
             SelCmd.Parameters.Add(New OleDbParameter("@KTID", OleDbType.Integer, 4, ParameterDirection.Input, True, CType(0, Byte), CType(0, Byte), "KoerperTeilID", DataRowVersion.Current, KTID))
         End If
         SelCmd.Transaction = dTrans
@@ -340,7 +340,7 @@ Partial Public Class clsDBRepMDB
             ' the return value. When Text is Nothing, the update count is returned.
             UpdateSymptomKTID = UpdCmd.ExecuteNonQuery()
             If IsNothing(Text) = False Then
-                UpdateSymptomKTID = deletedoublesympt2(Text, KTID)
+                UpdateSymptomKTID = deletedoublesympt2(Text, KTID, dTrans)
             End If
         Catch ex As Exception
             Throw New ApplicationException("clsDBRep.UpdateSymptomKTID Error!", ex)
@@ -404,7 +404,7 @@ Partial Public Class clsDBRepMDB
             End If
             'get all leitsymptome
 
-            dr = GetReader("Select * from Leitsymptome", CommandBehavior.CloseConnection, dTrans)
+            dr = GetReader("Select * from Leitsymptome", CommandBehavior.Default, dTrans)
             Dim dr4 As DataTable, drNew As DataRow, drOld As DataRow
             While dr.Read
                 ' Duplicates are rows with exactly the same Name. Each row read repeats the lookup
@@ -532,6 +532,7 @@ Partial Public Class clsDBRepMDB
             If blnNeedsTrans Then dTrans.Rollback()
             Throw New ApplicationException("clsDBRep.deleteDoubleFav Error", ex)
         Finally
+            If blnNeedsTrans Then dTrans = Nothing
             If Not drOld Is Nothing Then
                 drOld.Close() : drOld = Nothing
             End If
