@@ -35,7 +35,7 @@ Partial Public Class clsDBRepMDB
       End If
 
       '' Search if there is a double
-      dr = GetReader("Select * from FavFolder", System.Data.CommandBehavior.CloseConnection, dTrans)
+      dr = GetReader("Select * from FavFolder", System.Data.CommandBehavior.Default, dTrans)
 
       Dim drLoop As DataRow, drdouble As DataRow, dtFolder As DataTable
       Dim i As Integer
@@ -111,7 +111,7 @@ Partial Public Class clsDBRepMDB
       End If
 
       '' Search if there is a double
-      dr = GetReader("Select * from KoerperTeile", System.Data.CommandBehavior.CloseConnection, dTrans)
+      dr = GetReader("Select * from KoerperTeile", System.Data.CommandBehavior.Default, dTrans)
       Dim drLoop As DataRow, drdouble As DataRow, dtKT As DataTable
       Dim i As Integer
       While dr.Read
@@ -372,6 +372,7 @@ Partial Public Class clsDBRepMDB
       cmAdd.Transaction = dTrans
       Return cmAdd.ExecuteReader(CommandBehavior)
     Catch exCmd As Exception
+      If bconnsave Then ConMed.Close()
       Throw New System.ApplicationException("clsDBRep.GetReaderLSByName Error! ", exCmd)
     Finally
       cmAdd = Nothing
