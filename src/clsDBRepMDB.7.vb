@@ -190,6 +190,7 @@ Partial Public Class clsDBRepMDB
                 gStatus = "Open Database try! Connection:" & nConnection.ConnectionString
                 nConnection.Open()
                 ConMed = nConnection
+                FileName = nConnection.DataSource
                 DBPath = IO.Path.GetDirectoryName(FileName)
                 mFileName = FileName
                 ' The highest ID of each table is cached once per open; it is read only after
@@ -210,9 +211,10 @@ Partial Public Class clsDBRepMDB
                 Console.WriteLine(Ex.ToString())
                 ' With i running from 0, this allows at most eleven attempts before giving up.
                 If i >= 10 Then Throw New ApplicationException("Could not open Database! File: " & FileName & " Connectionstring: " & Connection, Ex)
-                ' On a later success, DBPath and mFileName take this fallback file in the
-                ' application folder, not the name passed in.
+                ' On a later success, DBPath and mFileName take the file the connection opened,
+                ' such as this fallback file in the application folder, not the name passed in.
                 FileName = IO.Path.Combine(My.Application.Info.DirectoryPath, "NORDEVELORIUM.MDB")
+                If i = 0 Then Connection = ""
                 ' From the second failure on, the user is asked for a connection string, prefilled
                 ' with the last one tried.
                 If i >= 1 Then Connection = InputBox(GetLang("EnterConString", "Bitte Verbindungszeichenfolge eingeben!", "general"), GetLang("ConTry", "Verbindungsversuch ", "general") & i, Connection)
