@@ -93,9 +93,8 @@ Partial Public Class clsDBRepMDB
                         Me.dtLS.Clear()
                         Me.EnforceConstraints = True
                     Else
-                        ' A second failure here does not throw. Leitsymptome keeps whatever was
-                        ' filled and loading goes on.
-                        Exit While
+                        ' A second failure here aborts the load.
+                        Throw New System.Exception("dtLS Constraint Exception!", ex)
                     End If
                 End Try
             End While
@@ -232,6 +231,7 @@ restartSymptomeTable:
                     Me.dtFavFolder.Clear()
 
                     Me.EnforceConstraints = True
+                    Me.TAfavFolder.Fill(Me.dtFavFolder)
                 End If
             Catch ex As OleDbException
                 ' This is the code the message reports as table not found. The user is told and
