@@ -7,13 +7,18 @@ Public Class clsXML
             Dim NewXMLNode As XmlNode
             Dim XMLParentOfOld As XmlNode
             XMLParentOfOld = XMLNode.ParentNode
-            ' The old node is detached first; if a later step throws, it stays detached and
+            ' The new node is created before the old node is detached; if a later step throws,
             ' Nothing is returned.
-            XMLParentOfOld.RemoveChild(XMLNode)
             NewXMLNode = XMLNode.OwnerDocument.CreateNode(XMLNode.NodeType, XMLNode.Prefix, NewName, XMLNode.NamespaceURI)
+            If XMLNode.Attributes IsNot Nothing AndAlso NewXMLNode.Attributes IsNot Nothing Then
+                For Each attr As XmlAttribute In XMLNode.Attributes
+                    NewXMLNode.Attributes.Append(CType(attr.CloneNode(True), XmlAttribute))
+                Next
+            End If
+            XMLParentOfOld.RemoveChild(XMLNode)
             CopyXMLNodes(XMLNode, NewXMLNode)
-            ' The renamed node goes last among its siblings; only child nodes move, not
-            ' attributes.
+            ' The renamed node goes last among its siblings; child nodes move and attributes
+            ' are copied.
             XMLParentOfOld.AppendChild(NewXMLNode)
             If Not n Is Nothing Then
                 n.Tag = NewXMLNode
