@@ -26,21 +26,24 @@ Public Class clscolMenus
 
         Dim myParent As ToolStripMenuItem
         Dim [mybase] As ToolStripMenuItem
+        Dim myItems As ToolStripItemCollection
 
         ' A folder, or an entry that already has children, takes the new item as a child. A plain
-        ' entry gets a sibling under its own owner item.
+        ' entry gets a sibling in its own owner's item list.
         If m.isFolder Or m.mToolStripMenuITem.HasDropDownItems Then
             myParent = m.mToolStripMenuITem
+            myItems = myParent.DropDownItems
         Else
             myParent = DirectCast(m.mToolStripMenuITem.OwnerItem, ToolStripMenuItem)
+            myItems = m.mToolStripMenuITem.Owner.Items
         End If
 
         If isSeparator Then
-            myParent.DropDownItems.Add(New ToolStripSeparator)
+            myItems.Add(New ToolStripSeparator)
             ' Separators return Nothing, so callers must check before using the result.
             Return Nothing
         Else
-            [mybase] = myParent.DropDownItems.Add(Name)
+            [mybase] = myItems.Add(Name)
             ' The shared image list is attached only to a drop-down that has none yet. Later
             ' entries reuse it.
             If [mybase].Owner.ImageList Is Nothing Then [mybase].Owner.ImageList = frmMain.IL
@@ -150,7 +153,7 @@ Public Class clscolMenus
 
     Private Sub MS_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MS.MouseClick
         Dim tsmi As ToolStripMenuItem
-        tsmi = TryCast(sender, ToolStripMenuItem)
+        tsmi = TryCast(MS.GetItemAt(e.Location), ToolStripMenuItem)
         If tsmi IsNot Nothing Then
             gStatus = tsmi.Text & " was clicked with " & e.Button.ToString
         End If
