@@ -46,7 +46,7 @@ Partial Public Class clsDBRep
             ' without a separator: "abc" plus "def" gives "abcdef", while "abcdef" plus "cd" stays
             ' "abcdef".
             If InStr(1, dRowDest.Beschreibung, drSource.Beschreibung) = 0 Then dRowDest.Beschreibung = dRowDest.Beschreibung & drSource.Beschreibung
-        ElseIf Not IsDBNull(drSource.Beschreibung) Then
+        ElseIf Not drSource.IsBeschreibungNull Then
             dRowDest.Beschreibung = drSource.Beschreibung
         End If
 
