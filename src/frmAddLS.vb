@@ -196,23 +196,21 @@ Friend Class frmAddLS
         ' When the text is empty or OK was not chosen, LSRow is not assigned, so the caller's
         ' value stays as it was.
         If Not lstLs.Text = "" And ex = "OK" Then
-            If lstLs.SelectedIndex > -1 Then
-                If CType(lstLs.SelectedItem, DataRowView).Item("Name").ToString.Trim = lstLs.Text Then
-                    LSRow = _clsdbRep.Leitsymptome.FindByID(lstLs.SelectedValue)
-                Else
-                    query = "Name = " & Tools.MakeFitForQueryP(lstLs.Text, False)
-                    Rows = _clsdbRep.Leitsymptome.Select(query)
-                    Select Case Rows.GetUpperBound(0)
-                        Case -1
-                            ' An unknown name is reported and LSRow is set to Nothing.
-                            MsgBox(System.String.Format(GetLang("LSDoesNotExist", "Leitsymptom {0} existiert nicht!", lstLs.Text), lstLs.Text))
-                            LSRow = Nothing
-                        Case 0
-                            LSRow = Rows(0)
-                        Case Else
-                            Throw New ApplicationException("Leitsymptom " & lstLs.Text & " doppelt!")
-                    End Select
-                End If
+            If lstLs.SelectedIndex > -1 AndAlso CType(lstLs.SelectedItem, DataRowView).Item("Name").ToString.Trim = lstLs.Text Then
+                LSRow = _clsdbRep.Leitsymptome.FindByID(lstLs.SelectedValue)
+            Else
+                query = "Name = " & Tools.MakeFitForQueryP(lstLs.Text, False)
+                Rows = _clsdbRep.Leitsymptome.Select(query)
+                Select Case Rows.GetUpperBound(0)
+                    Case -1
+                        ' An unknown name is reported and LSRow is set to Nothing.
+                        MsgBox(System.String.Format(GetLang("LSDoesNotExist", "Leitsymptom {0} existiert nicht!", "general"), lstLs.Text))
+                        LSRow = Nothing
+                    Case 0
+                        LSRow = Rows(0)
+                    Case Else
+                        Throw New ApplicationException("Leitsymptom " & lstLs.Text & " doppelt!")
+                End Select
             End If
         End If
     End Sub
@@ -226,7 +224,9 @@ Friend Class frmAddLS
     End Sub
 
     Private Sub lstLS_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles lstLs.MouseDoubleClick
-        btnOK_Click(btnOK, New System.EventArgs())
+        If btnOK.Enabled Then
+            btnOK_Click(btnOK, New System.EventArgs())
+        End If
 
     End Sub
 
@@ -279,7 +279,7 @@ Friend Class frmAddLS
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
         ' A key-down message (&H100) carrying Enter runs the OK action and is not passed on to the
         ' base window procedure.
-        If (m.Msg = &H100) AndAlso (CInt(m.GetLParam(GetType(System.Windows.Forms.Keys))) = Keys.Enter) Then
+        If (m.Msg = &H100) AndAlso (m.WParam.ToInt32() = Keys.Enter) AndAlso btnOK.Enabled Then
             'Your Default Button's Action
             btnOK_Click(Nothing, Nothing)
         Else
