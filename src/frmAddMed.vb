@@ -42,6 +42,7 @@ Friend Class frmAddMed
 		
 		
 		Me.txtMedName.Text = ""
+		Me.txtLink.Text = ""
 		' Indeterminate marks a flag as not set. Only Checked is stored as True when adding.
 		Me.chkBody.CheckState = CheckState.Indeterminate
 		Me.chkSpirit.CheckState = CheckState.Indeterminate
@@ -131,11 +132,11 @@ ErrHandler:
 					End If
 				End If
 				medRow.Name = Me.txtMedName.Text & If(link, "@" & Me.txtLink.Text, "")
-            ' Any state other than Unchecked is stored as True here, Indeterminate included.
-            medRow.Koerper = (Me.chkBody.CheckState > 0)
-            medRow.Geist = (Me.chkSpirit.CheckState > 0)
-            medRow.Rechts = (Me.chkRight.CheckState > 0)
-            medRow.Links = (Me.chkLeft.CheckState > 0)
+            ' Only Checked is stored as True, as when adding.
+            medRow.Koerper = (Me.chkBody.CheckState = CheckState.Checked)
+            medRow.Geist = (Me.chkSpirit.CheckState = CheckState.Checked)
+            medRow.Rechts = (Me.chkRight.CheckState = CheckState.Checked)
+            medRow.Links = (Me.chkLeft.CheckState = CheckState.Checked)
             medRow.PotenzMin = Me.txtPotenzMin.Text
             medRow.PotenzMax = Me.txtPotenzMax.Text
             medRow.Beschreibung = Me.txtDescription.Text
@@ -148,6 +149,7 @@ ErrHandler:
 			Me.Close()
 			ex = ""
 		End If
+		ex = ""
 	End Sub
 	
 	
@@ -162,9 +164,13 @@ ErrHandler:
 	End Sub
 	
 	Private Sub txtMedName_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtMedName.TextChanged
-		' OK turns on once the trimmed name is longer than one character, and this handler never
-		' turns it off again.
-		If Len(Trim(Me.txtMedName.Text)) > 1 Then Me.btnOK.Enabled = True
+		' An "@" that arrives by pasting is removed, as typing it is blocked in KeyPress.
+		If Me.txtMedName.Text.Contains("@") Then
+			Me.txtMedName.Text = Me.txtMedName.Text.Replace("@", "")
+			Me.txtMedName.SelectionStart = Me.txtMedName.Text.Length
+		End If
+		' OK is enabled only while the trimmed name is longer than one character.
+		Me.btnOK.Enabled = Len(Trim(Me.txtMedName.Text)) > 1
 	End Sub
 	
 	Private Sub frmAddMed_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
