@@ -26,6 +26,7 @@ Friend Class frmAlert
             lbltxt.Left = Me.Width - lbltxt.Width
         End If
 
+        Exitcode = CType(ExitCodes.abbrechen - 1, ExitCodes)
         Me.ShowDialog()
         ' Exitcode holds the enum value minus one, so Tag 0 with the box unchecked comes back as
         ' zusammenfuehren (1).
