@@ -205,7 +205,8 @@ LabelCheck:
                                         ' LabelCheck. If it is still taken, the duplicate handling
                                         ' repeats; if it is free, the medicine goes through the
                                         ' normal import prompt.
-                                        rowMedSource.Name = InputBox(GetLang("MedName", "Name des Medikaments?", "general"), GetLang("Name", "Name", "general"), rowMedSource.Name)
+                                        Dim strNewName As String = InputBox(GetLang("MedName", "Name des Medikaments?", "general"), GetLang("Name", "Name", "general"), rowMedSource.Name)
+                                        If strNewName <> "" Then rowMedSource.Name = strNewName
                                         GoTo LabelCheck
                                     Case frmAlert.ExitCodes.ueberspringen 'überspringen 
                                     Case frmAlert.ExitCodes.abbrechen 'abbrechen
@@ -319,12 +320,12 @@ LabelCheck:
             Finally
                 If blnOpen Then _clsdbRep.ConMed.Close()
             End Try
-            Me.Cursor = Cursors.Default
-            Me.cmdAnalyse.Enabled = True
-            Me.cmdImport.Enabled = True
         Else
             MsgBox(String.Format(GetLang("FileXNotfound", "Datei {0} nicht vorhanden!", Me), FileName), MsgBoxStyle.OkOnly, "Achtung!")
         End If
+        Me.Cursor = Cursors.Default
+        Me.cmdAnalyse.Enabled = True
+        Me.cmdImport.Enabled = True
     End Sub
     ''' <summary>
     ''' Folders are handled first, each with its favourites, and then the favourites without a
@@ -457,7 +458,7 @@ LabelCheck:
 
     Private Sub frmImportDB_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         ' The stored value is read back at Load as the dialog's starting location.
-        SaveSetting("nordevel", "frmImportDB", "Path", cdlg1.FileName)
+        If cdlg1.FileName <> "" Then SaveSetting("nordevel", "frmImportDB", "Path", Path.GetDirectoryName(cdlg1.FileName))
         If Not clsDBSource Is Nothing Then
             If clsDBSource.ConMed.State <> ConnectionState.Closed Then clsDBSource.ConMed.Close()
             clsDBSource = Nothing
