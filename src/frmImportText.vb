@@ -113,7 +113,7 @@ Public Class frmImportText
                     ldsRep_Leitsymptome = _clsdbRep.Leitsymptome
                     ldsRep_KoerperTeile = _clsdbRep.KoerperTeile
 
-                    Do While i <= lMarkText.GetUpperBound(0)
+                    Do While i <= lMarkText.GetUpperBound(0) OrElse lLinepush <> ""
 
                         ' lLinepush holds the rest of a line from the next marker on, so several
                         ' marked entries on one line are read one after another before the next
@@ -143,10 +143,10 @@ Public Class frmImportText
                         ' dashes, ldashloop holds the position of "+**", which marks a body part
                         ' nested under the current one.
                         If lFirstAsteriskPos Then
-                            If InStr(1, lLine, "-*") Then
+                            If lFirstAsteriskPos > 1 AndAlso Mid(lLine, lFirstAsteriskPos - 1, 1) = "-" Then
                                 lStars = 5
                                 Do
-                                    If InStr(1, lLine, New String("-"c, lStars) & "*") Then
+                                    If lFirstAsteriskPos > lStars AndAlso Mid(lLine, lFirstAsteriskPos - lStars, lStars) = New String("-"c, lStars) Then
                                         Exit Do
                                     End If
                                     lStars = lStars - 1
@@ -251,10 +251,10 @@ JumpOuter:
                                     lNewBeschreibung = ""
                                     lKTName = ""
                                     lKoerperTeilText = ""
+MedLoop:
                                     If lLine = "" Then
                                         Throw New ApplicationException("Import: pin empty!")
                                     End If
-MedLoop:
                                     tslblStatus.Text = "Med: " & lLine
                                     ' A new name gets the running maximum ID plus one. An existing
                                     ' name is either merged, keeping its old description in front
