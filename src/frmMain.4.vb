@@ -366,6 +366,8 @@ Exit Sub
 						Catch ex As Exception
 							eventArgs.CancelEdit = True
 							mSelNode.Text = OldText
+							HandleError(ex, "frmMain.tvMed_AfterLabelEdit")
+							Return
 						End Try
 						If Not mSelNode.Parent Is Nothing Then
 							addVergleichsMedikamenteToSymptom(mSelNode)
