@@ -121,7 +121,7 @@ Partial Friend Class frmMain
                         ' If the node being removed is the one the caller is editing, LSNode is
                         ' redirected to the node of the surviving link. This way the caller keeps
                         ' a live node after the merge.
-                        If node Is LSNode Then
+                        If node IsNot Nothing AndAlso node Is LSNode Then
                             LSOMrowFound = CType(_clsdbRep.LeitsymptomeOfMedikament.Select("LeitSymptomID = " & ls_new_row.ID & " AND MedikamentID = " & LSOMrow.MedikamentID), dsRep.LeitsymptomeOfMedikamentRow())
                             tmp = tvMed.Nodes.Find("Med" & LSOMrowFound(0).MedikamentID & "LS" & ls_new_row.ID & "LSOMID" & LSOMrowFound(0).ID, True)
                             LSNode = tmp(0)
@@ -131,7 +131,9 @@ Partial Friend Class frmMain
                         ' link to the surviving key symptom.
                         LSOMrow.Delete()
 
-                        node.Remove()
+                        If node IsNot Nothing Then
+                            node.Remove()
+                        End If
                         node = Nothing
 
 
@@ -271,6 +273,7 @@ ErrorHandler:
                 Exit Sub
 
             Catch ex As Exception
+                Cancel = True
                 HandleError(ex, "frmMain.UpdateKoerperTeil")
                 Exit Sub
             Finally
@@ -282,8 +285,13 @@ ErrorHandler:
             ' then deletes the row.
             If MsgBox(String.Format(GetLang("SetKTUndefined", "Möchten Sie KoerperTeil {0} wirklich auf undefiniert setzen?", "general"), KTrow.Name), MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 ' Nothing as target makes UpdateKTNodes match symptoms with KoerperTeilID IS NULL.
-                UpdateKTNodes(KTrow, Nothing)
-                KTrow.Delete()
+                Try
+                    UpdateKTNodes(KTrow, Nothing)
+                    KTrow.Delete()
+                Catch ex As Exception
+                    Cancel = True
+                    HandleError(ex, "frmMain.UpdateKoerperTeil")
+                End Try
 
             Else
                 Cancel = True
@@ -431,8 +439,7 @@ NextSymptRow:
 
 
         Catch ex As Exception
-            HandleError(ex, "frmMain.UpdateKTNodes")
-            Exit Sub
+            Throw New ApplicationException("frmMain.UpdateKTNodes Error!", ex)
 
         Finally
             tvMed.EndUpdate()
@@ -601,6 +608,8 @@ ErrorHandler:
             Me.Cursor = Cursors.Default
 
         Catch ex As Exception
+            tvMed.EndUpdate()
+            Me.Cursor = Cursors.Default
             HandleError(ex, "frmMain.tvMed_AfterExpand")
             Exit Sub
 
