@@ -571,7 +571,7 @@ ErrHandler:
                 medid = CInt(DR("MedikamentID")) 'all dupplicate MedR's 
 
                 ' Delete Doubles In Nodes (of found dupplicate SOMs)
-                If Not SelNode Is Nothing AndAlso (medid = CInt(SelNode.Parent.Parent.Tag) And medid <> lastMedID) Then
+                If Not SelNode Is Nothing AndAlso (medid = DirectCast(SelNode.Parent.Parent.Tag, MedikamenteRow).ID And medid <> lastMedID) Then
                     'not lastmedID: Multiple Entries or all SubRows are not exist anymore
                     SelNode = tvMed.Nodes.Find("Med" & medid & "Sympt" & FirstID & "SOM" & CInt(DR("ID")), True)(0)
                 End If
