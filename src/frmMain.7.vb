@@ -293,24 +293,26 @@ Partial Friend Class frmMain
                     Throw New ApplicationException("frmMain.UpdateSymptomText Double Symp Node: Med" & CStr(SymptomOFMedRow.MedikamentID) & "Sympt" & CStr(SymptomOFMedRow.SymptomID) & "SOM" & CStr(SymptomOFMedRow.ID))
                 End If
 
-                If SympR IsNot Nothing And SOMNode IsNot Nothing Then
+                If SympR IsNot Nothing Then
                     Try
                         SymptomOFMedRow.SymptomID = SympR.ID
                         ' The key is rebuilt after the SymptomID change, so Find with the merged
                         ' symptom's ID locates this node.
-                        SOMNode.Name = "Med" & CStr(SymptomOFMedRow.MedikamentID) & "Sympt" & CStr(SymptomOFMedRow.SymptomID) & "SOM" & CStr(SymptomOFMedRow.ID)
-                        SOMNode.Tag = SympR
+                        If SOMNode IsNot Nothing Then
+                            SOMNode.Name = "Med" & CStr(SymptomOFMedRow.MedikamentID) & "Sympt" & CStr(SymptomOFMedRow.SymptomID) & "SOM" & CStr(SymptomOFMedRow.ID)
+                            SOMNode.Tag = SympR
+                        End If
                     Catch ex As ConstraintException
                         ' A ConstraintException here means the medicament already links to SympR.
                         ' That duplicate link and its node are dropped. If the caller's node was
                         ' the one dropped, Selnode moves to the node of the existing link, so the
                         ' ByRef argument still points into the tree.
-                        If SOMNode Is Selnode Then
+                        If SOMNode IsNot Nothing AndAlso SOMNode Is Selnode Then
                             Dim SomR As dsRep.SymptomeOFMedikamentRow = _
                                 CType(_clsdbRep.SymptomeOFMedikament.Select("MedikamentID = " & CStr(SymptomOFMedRow.MedikamentID) & " AND SymptomID = " & CStr(SympR.ID))(0), dsRep.SymptomeOFMedikamentRow)
                             Selnode = tvMed.Nodes.Find("Med" & CStr(SomR.MedikamentID) & "Sympt" & CStr(SomR.SymptomID) & "SOM" & CStr(SomR.ID), True)(0)
                         End If
-                        SOMNode.Remove()
+                        If SOMNode IsNot Nothing Then SOMNode.Remove()
                         SymptomOFMedRow.Delete()
                         myKT = True
                         SOMNode = Nothing
