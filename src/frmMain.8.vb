@@ -287,9 +287,9 @@ Partial Friend Class frmMain
                 If Not MedRow Is Nothing Then
 
                     ' The favourite row is written before the menu item is added.
-                    ' selMenu.FolderRow must be set, because its ID is read for the menu key.
+                    ' The menu key uses the folder ID, or 0 when selMenu.FolderRow is Nothing (root).
                     FavRow = _clsdbRep.InsertFavorite((selMenu.FolderRow), MedRow)
-                    favMen = selMenu.addMenu(MedRow.Name, FavRow, (selMenu.FolderRow), MedRow, "FavFldr" & CStr(selMenu.FolderRow.ID) & "Med" & CStr(MedRow.ID), 4)
+                    favMen = selMenu.addMenu(MedRow.Name, FavRow, (selMenu.FolderRow), MedRow, "FavFldr" & CStr(If(selMenu.FolderRow Is Nothing, 0, selMenu.FolderRow.ID)) & "Med" & CStr(MedRow.ID), 4)
                 End If
             Else
                 MsgBox(GetLang("NoMedSelected", "Es wurde kein Medikament ausgewählt", "general"))
@@ -437,7 +437,7 @@ Partial Friend Class frmMain
                                 ElseIf SourceNT = NodeTypes.Leitsymptom Then
                                     DragDropLSOnSympt(TargetNode, SourceNode, e)
                                 Else
-                                    e.Effect = DragDropEffects.Move
+                                    e.Effect = DragDropEffects.None
                                 End If
                             Case 5
                                 If SourceNT = NodeTypes.Symptom AndAlso (Not (SourceNode.Parent.Name = TargetNode.Parent.Name) Or Not blnIsSameDS) Then
