@@ -42,7 +42,7 @@ Friend Class frmSRLSS
 		Me.cmnuRegExSearch.Items.Clear()
 		For Each xnode In nRegExMenu.ChildNodes
 			LSName = xnode.Item("character").InnerText
-			If LSName = "k" Then
+			If LSName = "k" AndAlso System.Diagnostics.Debugger.IsAttached Then
 				System.Diagnostics.Debugger.Break()
 			End If
 			LSDescription = xnode.Item("description").InnerText
@@ -56,8 +56,8 @@ Friend Class frmSRLSS
 		item = Me.cmnuRegExSearch.Items.Add(GetLang("Credits", "Credits", Me))
 		' The credits come from the first comment node among the top-level siblings. If there is
 		' none, the item gets no tooltip.
-		xnode = xmldoc.ChildNodes(0).NextSibling
-		Do Until xnode.NodeType = Xml.XmlNodeType.Comment
+		xnode = xmldoc.FirstChild
+		Do Until xnode Is Nothing OrElse xnode.NodeType = Xml.XmlNodeType.Comment
 			xnode = xnode.NextSibling
 			If xnode Is Nothing Then
 				Exit Do
@@ -233,7 +233,7 @@ ErrHandler:
     Private Sub SRSymptome(ByRef tvSympt As TreeView)
         gStatus = "_frmSRLSS.SRSymptome Start"
         Dim n As TreeNode
-        Dim CaseSensitive As Boolean
+        Dim CaseSensitive As Boolean = _clsdbRep.CaseSensitive
         Dim ErrMsgbuf As String = ""
         Try
             n = tvSympt.Nodes.Item("root").Nodes.Item("Symptome")
@@ -486,7 +486,12 @@ ErrHandler:
     Private Sub SearchReplace(ByRef s As String)
         If Not chkRegEx.Checked Then
             tslbl1.Text = GetLang("Replacing", "Ersetzt ", Me) & " " & s
-            s = Replace(s, txtSearch.Text, txtreplace.Text, , , If(chkOptionCompare.Checked, CompareMethod.Binary, CompareMethod.Text))
+            If chkHoleWord.Checked Then
+                Dim repl As String = txtreplace.Text
+                s = Regex.Replace(s, "(?<=^|[ ,.;])" & Regex.Escape(txtSearch.Text) & "(?=$|[ ,.;])", Function(m As Match) repl, If(chkOptionCompare.Checked, RegexOptions.None, RegexOptions.IgnoreCase))
+            Else
+                s = Replace(s, txtSearch.Text, txtreplace.Text, , , If(chkOptionCompare.Checked, CompareMethod.Binary, CompareMethod.Text))
+            End If
         Else
             tslbl1.Text = GetLang("Replacing", "Ersetzt ", Me) & " " & s
             s = _Regex.Replace(s, txtreplace.Text)
@@ -557,6 +562,7 @@ ErrHandler:
 		txtSearch_TextChanged(sender, e)
 	End Sub
 	Private Sub txtSearch_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSearch.TextChanged
+		tslbl1.Text = ""
 		If txtSearch.Text.Length > 0 Then
 			_blnSearchNext = False
 			' Any change to the text or options drops earlier hits, because they may no longer
@@ -583,7 +589,6 @@ ErrHandler:
 		Else
 			btnSearch.Enabled = False
 		End If
-		tslbl1.Text = ""
 		tspb1.Value = 0
 	End Sub
 	Private Sub btnShowRegExReplace_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnShowRegExReplace.MouseDown
@@ -624,6 +629,9 @@ ErrHandler:
 					ElseIf TypeOf n.Tag Is dsRep.SymptomeRow Then
 						ReplaceNodeSympt(n, LastSel)
 					End If
+				End If
+				If LastSel = dlgYesNoAlways.enumYesNoAlways.Cancel Then
+					Exit For
 				End If
 			Next n
 		Catch ex As Exception
