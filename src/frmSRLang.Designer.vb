@@ -261,7 +261,7 @@ Partial Class frmSRLang
         '
         'cmnuRegExReplace
         '
-        Me.cmnuRegExReplace.Name = "cmnuRegExSearch"
+        Me.cmnuRegExReplace.Name = "cmnuRegExReplace"
         Me.cmnuRegExReplace.Size = New System.Drawing.Size(61, 4)
         '
         'btnShowRegExSearch
