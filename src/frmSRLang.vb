@@ -100,8 +100,8 @@ Friend Class frmSRLang
         t = cmnuRegExSearch.Items.Add(GetLang("Credits", "Credits", Me))
         ' The Credits tooltip is the text of the first comment among the document's top-level
         ' nodes. If there is none, tn ends as Nothing and the item keeps no tooltip.
-        tn = xDOC.ChildNodes(0).NextSibling
-        While (tn.NodeType <> XmlNodeType.Comment)
+        tn = xDOC.FirstChild
+        While (Not tn Is Nothing AndAlso tn.NodeType <> XmlNodeType.Comment)
             tn = tn.NextSibling
             If tn Is Nothing Then
                 Exit While
@@ -220,7 +220,9 @@ Friend Class frmSRLang
         Else
             btnSearch.Enabled = False
         End If
-        tslbl1.Text = ""
+        If Not (chkRegEx.Checked AndAlso txtSearch.Text.Length > 0 AndAlso _RegEx Is Nothing) Then
+            tslbl1.Text = ""
+        End If
         tspb1.Value = 0
 
     End Sub
@@ -476,9 +478,15 @@ Friend Class frmSRLang
                 If n.NodeType = XmlNodeType.Text OrElse n.NodeType = XmlNodeType.Element Then
                     tslbl1.Text = GetLang("Replacing", "Ersetzt ", Me) & " " & nFind.Text
                     If Not chkRegEx.Checked Then
-                        ' Count -1 replaces every occurrence in the node text. Binary is
+                        ' Count -1 replaces every occurrence in the node text; with whole word on,
+                        ' only occurrences bounded like in ChkFoundWholeWord. Binary is
                         ' case-sensitive and Text ignores case, matching chkOptionCompare.
-                        nFind.Text = Replace(nFind.Text, txtSearch.Text, txtreplace.Text, 1, -1, If(chkOptionCompare.Checked, CompareMethod.Binary, CompareMethod.Text))
+                        If chkHoleWord.Checked Then
+                            Dim repl As String = txtreplace.Text
+                            nFind.Text = Regex.Replace(nFind.Text, "(?<=^|[ ,.;])" & Regex.Escape(txtSearch.Text) & "(?=$|[ ,.;])", Function(m As Match) repl, If(chkOptionCompare.Checked, RegexOptions.None, RegexOptions.IgnoreCase))
+                        Else
+                            nFind.Text = Replace(nFind.Text, txtSearch.Text, txtreplace.Text, 1, -1, If(chkOptionCompare.Checked, CompareMethod.Binary, CompareMethod.Text))
+                        End If
                         If n.NodeType = XmlNodeType.Text Then
                             n.Value = nFind.Text
                         Else
