@@ -179,6 +179,7 @@ ErrHandler:
 ErrHandler:
 		Dim errtext As String
 		errtext = "Status: " & gStatus & vbCrLf & "Fehler in _frmSearch2.btnQueryDirekt_Click" & vbCrLf & MakeErrText(Err)
+		Me.Cursor = System.Windows.Forms.Cursors.Default
 		If MsgBox(errtext, MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Critical, "Fehler! in Programmversion " & APPVersion()) = MsgBoxResult.Abort Then
             End
 		Else
