@@ -632,7 +632,7 @@ ErrHandler:
                     strOpLast = strOp
                 End If
             Else
-                strOpLast = strOpLast & strActWord
+                If strActWord.ToUpper = "AND" OrElse strActWord.ToUpper = "OR" Then strOpLast = strActWord
             End If
         Next
         MultipleFindWholeWord = blnDo
