@@ -142,7 +142,7 @@ L0:
     Private Sub initTreeview(ByRef tv As System.Windows.Forms.TreeView, ByRef Meds As dsRep.MedikamenteDataTable, Optional ByVal oldKeyEnsureVisible As Boolean = False)
         gStatus = "frmSymptome.initTreeview Start"
         Dim AltKey As String = ""
-        If Not (Meds Is Nothing) Then Selected = False Else Selected = True
+        If Not (Meds Is Nothing) Then Selected = True Else Selected = False
         tv.Cursor = System.Windows.Forms.Cursors.WaitCursor
         Try
             tv.BeginUpdate()
