@@ -103,7 +103,7 @@ ErrHandler:
         End If
 
         ' Deletes every symptom in the table, not only those shown under Selnode.
-        For Each SymptRow In _clsdbRep.Symptome
+        For Each SymptRow In _clsdbRep.Symptome.Select()
             SymptRow.Delete()
         Next
 
@@ -183,8 +183,8 @@ ErrHandler:
             SelNode.Remove()
             SelNode = ListNode.FirstNode
         End While
-        ' The emptied group node is removed as well.
-        ListNode.Remove()
+        ' The emptied body-part node is removed as well; the "undefMed" group stays.
+        If Not IsNothing(KTRow) Then ListNode.Remove()
     End Sub
 
     Public Sub mnuQueryEditSQL_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuQueryEditSQL.Click
@@ -236,7 +236,7 @@ ErrHandler:
         Else
             mnuQuerySearch.Enabled = False
             mnuQuerySearchOr.Enabled = False
-            mnuQueryEditSQL.Enabled = True
+            mnuQueryEditSQL.Enabled = False
             tvSympt.CheckBoxes = False
         End If
 
