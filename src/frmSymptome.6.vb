@@ -80,6 +80,7 @@ ErrHandle:
         Exit Sub
 
 ErrHandle:
+        eventArgs.CancelEdit = True
         sERR_TEXT = "Status: " & gStatus & vbCrLf & _
                     "Fehler in frmSymptome.tvsympt_AfterLabelEdit" & vbCrLf & _
                     modErrorHandling.MakeErrText(Err)
@@ -212,10 +213,10 @@ ErrHandle:
         Dim sERR_TEXT As String
         On Error GoTo ErrHandle
         gStatus = "frmSymptome.tvsympt_BeforeLabelEdit Start"
-        ' Uses mSelNode from MouseDown or NodeClick, not eventArgs.Node. Folder nodes, Root and
+        ' Uses eventArgs.Node, the node being edited. Folder nodes, Root and
         ' "undefMed..." body parts cannot be renamed. Like "Symptome*" also matches any key that
         ' starts with that text.
-        With mSelNode
+        With eventArgs.Node
             If .Name Like "Leitsymptome*" Or _
                .Name Like "Symptome*" Or _
                .Name Like "undefMed*" Or _
