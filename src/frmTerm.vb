@@ -22,6 +22,7 @@ Public Class frmTerm
         txtTerm.text = drTerm.Text
         txtBed.scrollbars = scrollbars.Vertical
         txtBed.text = ""
+        _changed = False
 
         Select Case Me.ShowDialog
             Case DialogResult.Cancel
