@@ -135,7 +135,7 @@ Module modAPI
     Public Function GetLastErrMsg() As String
 
         ' Read first so the message describes the code present on entry, before GetErrorMsg runs.
-        Dim lLastError As Integer = GetLastError()
+        Dim lLastError As Integer = Marshal.GetLastWin32Error()
         Dim MsgTx As String = GetErrorMsg(lLastError)
 
         GetLastErrMsg = MsgTx
