@@ -176,7 +176,7 @@ Module modArrangeArray
         UBoundOfArray = arrStrings.GetUpperBound(0)
         Dim NumElements As Integer = arrStrings.Length
         If NumElements >= 3 Then
-            For val = 3 To (2 ^ (NumElements - 2)) 'Don't check two+ at a time
+            For val = 3 To (2 ^ NumElements) - 2 'Don't check two+ at a time
                 ResultsClass = New clsStrResults
                 '& Let's try to avoid putting together the same words twice.
                 For iWords2 = lb To UBoundOfArray
