@@ -36,7 +36,7 @@ Module modErrorHandling
             FormatMessageFlags.FORMAT_MESSAGE_FROM_SYSTEM Or
             FormatMessageFlags.FORMAT_MESSAGE_IGNORE_INSERTS Or
             FormatMessageFlags.FORMAT_MESSAGE_MAX_WIDTH_MASK,
-            0, dwErrCode, Languages.SUBLANG_DEFAULT, sTxt, 256, 0)
+            0, dwErrCode, Languages.LANG_NEUTRAL, sTxt, 256, 0)
         If wLen > 0 Then
             ' The return value is the count of characters written, so this cuts off the padding. A
             ' return of 0 means the code has no system text.
@@ -56,9 +56,9 @@ Module modErrorHandling
     Public Function MakeErrText(ByVal ex As Exception, Optional ByVal CodeLoc As String = "") As String
         Dim s As String
         s = "Application Error " & " at " & My.Computer.Clock.GmtTime.ToString _
-          & vbCrLf & "Source: " & ex.Source.ToString _
+          & vbCrLf & "Source: " & Convert.ToString(ex.Source) _
          & vbCrLf & " gstatus: " & gStatus _
-          & vbCrLf & " CodeLoc: " & CodeLoc & " " & ex.TargetSite.ToString _
+          & vbCrLf & " CodeLoc: " & CodeLoc & " " & Convert.ToString(ex.TargetSite) _
            & vbCrLf & " Version: " & modGlobal.APPVersion() _
            & vbCrLf & ex.ToString & vbCrLf
 
