@@ -54,7 +54,7 @@ Module modFileFunc
         ' The first two characters, such as "C:", are taken as the drive.
         If IndexColon > 1 Then ChDrive(Left(path, 2))
         ' If path is not null , select that directory
-        If Dir(path) <> "" And CurDir() & "\" <> path Then
+        If Dir(path, FileAttribute.Directory) <> "" And CurDir() & "\" <> path Then
             ChDir(dirp(path))
         End If
 
@@ -100,6 +100,8 @@ cbErr:
             Case Err_DiskNotReady
                 msg = "Der Datenträger ist nicht bereit."
             Case Err_DeviceIO
+                msg = "Beim Zugriff auf das Gerät ist ein E/A-Fehler aufgetreten."
+            Case Err_DiskFull
                 msg = "Der Datenträger ist voll."
             Case Err_BadFileNameOrNumber, Err_BadFileName
                 msg = "Dieser Dateiname ist nicht zulässig."
@@ -189,6 +191,11 @@ cbErr:
                 msg = msg & vbCr & "Möchten Sie sie erstellen?"
                 If MsgBox(msg, vbYesNo, "Datei erstellen?") = vbNo Then _
                     Return 0
+                If Mode = LOADFILE Then
+                    freie = FreeFile()
+                    FileOpen(freie, NewFileName, OpenMode.Output)
+                    FileClose(freie)
+                End If
             End If
         End If
 
