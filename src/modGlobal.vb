@@ -289,6 +289,7 @@ ErrHandler:
     End Function
     Public Sub SendMail(ByVal StrMailfrom As String, ByVal StrMailTo As String, ByVal StrMailSubj As String, ByVal StrMailBody As String, ByVal FlagMailformat As Boolean)
         Dim objSmtp As System.Net.Mail.SmtpClient = New System.Net.Mail.SmtpClient
+        Dim objMail As System.Net.Mail.MailMessage = Nothing
         Try
             ' The mail goes to the local SMTP server on the default port. Errors, including every
             ' inner one, are shown in message boxes and not passed on.
@@ -296,7 +297,7 @@ ErrHandler:
 
             objSmtp.DeliveryMethod = System.Net.Mail.SmtpDeliveryMethod.Network
 
-            Dim objMail As New System.Net.Mail.MailMessage
+            objMail = New System.Net.Mail.MailMessage
             With objMail
                 .From = New System.Net.Mail.MailAddress(StrMailfrom)
                 .To.Add(StrMailTo)
@@ -312,6 +313,9 @@ ErrHandler:
                 ex = ex.InnerException
                 MsgBox(ex.Message)
             End While
+        Finally
+            If objMail IsNot Nothing Then objMail.Dispose()
+            objSmtp.Dispose()
         End Try
     End Sub
 
@@ -497,10 +501,13 @@ ErrHandler:
             cmnu = f.ContextMenuStrip
             If cmnu IsNot Nothing Then
                 cl.Add(cmnu)
-                For Each ltsi In cmnu.Items
-                    strCtrlName = CreateXMLKey(ltsi.Name)
-                    ltsi.Text = GetLang(strCtrlName, ltsi.Text, ctrlname)
-                    InitSubMenuItems(ltsi, ctrlname)
+                For Each tsItem As ToolStripItem In cmnu.Items
+                    If TypeOf tsItem Is ToolStripMenuItem Then
+                        ltsi = CType(tsItem, ToolStripMenuItem)
+                        strCtrlName = CreateXMLKey(ltsi.Name)
+                        ltsi.Text = GetLang(strCtrlName, ltsi.Text, ctrlname)
+                        InitSubMenuItems(ltsi, ctrlname)
+                    End If
                 Next
             End If
         End If
@@ -530,10 +537,13 @@ ErrHandler:
                     ' The first item decides whether the whole strip is handled as menu items or
                     ' as plain items.
                     If TypeOf (lTSTrip.Items(0)) Is ToolStripMenuItem Then
-                        For Each ltsi In lTSTrip.Items
-                            strCtrlName = CreateXMLKey(ltsi.Name)
-                            ltsi.Text = GetLang(strCtrlName, ltsi.Text, ctrlname)
-                            InitSubMenuItems(ltsi, ctrlname)
+                        For Each tsItem As ToolStripItem In lTSTrip.Items
+                            If TypeOf tsItem Is ToolStripMenuItem Then
+                                ltsi = CType(tsItem, ToolStripMenuItem)
+                                strCtrlName = CreateXMLKey(ltsi.Name)
+                                ltsi.Text = GetLang(strCtrlName, ltsi.Text, ctrlname)
+                                InitSubMenuItems(ltsi, ctrlname)
+                            End If
                         Next
                     Else
                         Dim lItem As ToolStripItem
@@ -551,10 +561,13 @@ ErrHandler:
                     If Not cl.Contains(cmnu) Then
                         cl.Add(cmnu)
 
-                        For Each ltsi In cmnu.Items
-                            strCtrlName = CreateXMLKey(ltsi.Name)
-                            ltsi.Text = GetLang(strCtrlName, ltsi.Text, ctrlname)
-                            InitSubMenuItems(ltsi, ctrlname)
+                        For Each tsItem As ToolStripItem In cmnu.Items
+                            If TypeOf tsItem Is ToolStripMenuItem Then
+                                ltsi = CType(tsItem, ToolStripMenuItem)
+                                strCtrlName = CreateXMLKey(ltsi.Name)
+                                ltsi.Text = GetLang(strCtrlName, ltsi.Text, ctrlname)
+                                InitSubMenuItems(ltsi, ctrlname)
+                            End If
                         Next
                     End If
                 End If
