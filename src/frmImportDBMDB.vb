@@ -265,7 +265,8 @@ ASKANOTHERNAME:
                                         ' The new name is written into the source row, then the
                                         ' lookup runs again. A unique name goes down the new
                                         ' remedy path, and another clash asks again.
-                                        drowMedSource.Name = InputBox(GetLang("MedName", "Name des Medikaments?", "general"), GetLang("Name", "Name", "general"), drowMedSource.Name, -1, -1)
+                                        Dim strNewName As String = InputBox(GetLang("MedName", "Name des Medikaments?", "general"), GetLang("Name", "Name", "general"), drowMedSource.Name, -1, -1)
+                                        If strNewName <> "" Then drowMedSource.Name = strNewName
                                         GoTo ASKANOTHERNAME
                                     Case frmAlert.ExitCodes.ueberspringen
 
@@ -388,13 +389,13 @@ IMPORTEND:
                     _clsdbRep.ConMed.Close()
                 End If
             End Try
-            Me.Cursor = Cursors.Default
-            Me.cmdAnalyse.Enabled = True
-            Me.cmdImport.Enabled = True
 
         Else
             MsgBox(String.Format(GetLang("FileNotFound", "Datei {0} nicht vorhanden!", "general"), strFileName), , "Achtung!")
         End If
+        Me.Cursor = Cursors.Default
+        Me.cmdAnalyse.Enabled = True
+        Me.cmdImport.Enabled = True
     End Sub
 
 
@@ -679,7 +680,7 @@ IMPORTEND:
     End Sub
 
     Private Sub frmImportDB_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
-        SaveSetting("nordevel", "frmImportDBMDB", "Path", cdlg1.FileName)
+        If cdlg1.FileName <> "" Then SaveSetting("nordevel", "frmImportDBMDB", "Path", IO.Path.GetDirectoryName(cdlg1.FileName))
         If Not clsDBSource Is Nothing Then
             If clsDBSource.ConMed.State <> ConnectionState.Closed Then
                 clsDBSource.ConMed.Close()
