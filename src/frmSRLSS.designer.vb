@@ -241,7 +241,7 @@ Partial Class frmSRLSS
         '
         'cmnuRegExReplace
         '
-        Me.cmnuRegExReplace.Name = "cmnuRegExSearch"
+        Me.cmnuRegExReplace.Name = "cmnuRegExReplace"
         Me.cmnuRegExReplace.Size = New System.Drawing.Size(61, 4)
         '
         'btnSearch
