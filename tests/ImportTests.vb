@@ -212,7 +212,7 @@ Public Class ImportTests
         Dim f = OpenImportText(m)
         User.Ui(Sub() f.txtImport.Text = String.Join(vbCrLf, {
             "*****" & r, "****Zeile eins", "Zeile zwei", "***Leitsymptome", "***LS" & id & " **" & a,
-            "*a1", "lang", "+**B", "+**C", "*c1", "-*b1", "**D", "+**E *e1", "--**G" & id, "*g1"}) & vbCrLf)
+            "*a1", "lang", "+**B", "+**C", "*c1", "-*b1", "**D", "+**E *e1", "--**G" & id, "*g1 *g2"}))
         User.Start(Sub() f.mnuImport.PerformClick())
         Assert.Contains("speichern", Press("MessageBoxForm", "Yes"))
         ' The same remedy again is merged on request.
@@ -232,7 +232,8 @@ Public Class ImportTests
                     Assert.Equal(a & ": B", kt("b1"))
                     Assert.Equal(a & ": D: E", kt("e1"))
                     Assert.Equal("G" & id, kt("g1"))
-                    Assert.Equal(5, kt.Count)
+                    Assert.Equal("G" & id, kt("g2"))
+                    Assert.Equal(6, kt.Count)
                 End Sub)
     End Sub
 

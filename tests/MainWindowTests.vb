@@ -306,6 +306,15 @@ Public Class MainWindowTests
         User.Type(f, "txtMedName", "Edited" & u)
         User.Click(f, "OK")
         WaitUntil(Function() m.tvMed.Nodes.Find("Med" & id, True).Single().Text = "Edited" & u)
+        ' Right after that OK, the add dialog closed with its close box adds nothing.
+        Click(m.mnuAddMed)
+        f = User.WaitFor("frmAddMed")
+        User.Type(f, "txtMedName", "Closed" & u)
+        User.Type(f, "txtPotenzMin", "0")
+        User.Type(f, "txtPotenzMax", "0")
+        User.Start(Sub() f.Close())
+        WaitUntil(Function() Not f.Visible AndAlso m.Enabled)
+        Assert.Empty(User.Ui(Function() m.lclsDBRep.Medikamente.Select("Name = 'Closed" & u & "'")))
         ' A double-click on the remedy opens the same dialog.
         Pick(m.tvMed, "Med" & id)
         User.Start(Sub() Raise(m.tvMed, "OnDoubleClick", EventArgs.Empty))

@@ -481,6 +481,11 @@ Public Class SymptomWindowTests
     <Fact>
     Public Sub SearchAndReplaceRulesWholeWordCaseSteppingEqualTextsAndBadRegex()
         Dim x = ThreeRemedies()
+        Dim d = User.Ui(Function()
+                            Dim row = User.Main().lclsDBRep.AddSymptomeRow("Druck" & x.T & " Druck" & x.T & "gefuehl", x.K1)
+                            User.Main().lclsDBRep.SaveChanges(True, False)
+                            Return row
+                        End Function)
         Dim s = OpenSymptoms()
         ' Search and replace once, then Symptome suchen cancelled: both windows can be used again.
         User.Click(OpenSearchReplace(s), "Schließen")
@@ -516,6 +521,13 @@ Public Class SymptomWindowTests
         Assert.Equal("Die beiden Texte sind gleich!", Answer("OK"))
         SearchReplaceOptions(sr, "(Schmerz" & x.T, "X", regex:=True)
         Assert.False(User.Ui(Function() sr.btnSearch.Enabled))
+        ' Whole words only: the word inside a longer word stays.
+        SearchReplaceOptions(sr, "Druck" & x.T, "Zug" & x.T, wholeWord:=True)
+        User.Click(sr, "Suchen")
+        Assert.Equal("1 Symptome gefunden", Answer("OK"))
+        User.Click(sr, "Ersetzen")
+        WaitUntil(Function() d.Text <> "Druck" & x.T & " Druck" & x.T & "gefuehl", "replaced")
+        Assert.Equal("Zug" & x.T & " Druck" & x.T & "gefuehl", User.Ui(Function() d.Text))
         User.Click(sr, "Schließen")
         Assert.Equal("Schmerz" & x.T, User.Ui(Function() x.S1.Text))
     End Sub
