@@ -63,9 +63,9 @@ Public Class frmLog
             Clipboard.SetText(s, TextDataFormat.Text)
             s = s.Replace(vbCr, "%0D")
             s = s.Replace(vbLf, "%0A")
-            Dim foo As String = "mailto:author@mail.example" & "?subject=log nordevel" & APPVersion() & "&body=" _
+            Dim mailToUrl As String = "mailto:author@mail.example" & "?subject=log nordevel" & APPVersion() & "&body=" _
                                  & GetLang("PleasePasteClipboard", "Bitte kopieren sie den Text aus der Zwischenablage in die Mail(Bearbeiten:Einfügen oder STRG+V)!", Me) & ""
-            System.Diagnostics.Process.Start(foo)
+            System.Diagnostics.Process.Start(mailToUrl)
         Catch ex As Exception
             Throw New ApplicationException("frmLog.mnuSend_Click error!", ex)
         End Try
