@@ -35,6 +35,12 @@ Friend Module User
         t.IsBackground = True
         t.Start()
         ready.WaitOne()
+        ' At the end of the run the test domain is unloaded, which aborts the program's thread and
+        ' shows its error dialog. Disposing the windows first lets the program end by itself.
+        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub()
+                                                             mPump.BeginInvoke(Sub() Application.OpenForms.Cast(Of Form).ToList().ForEach(Sub(f) f.Dispose()))
+                                                             t.Join(10000)
+                                                         End Sub
         ' The first start shows the info and licence dialogs; the user reads and accepts them.
         Dim deadline = Now.AddSeconds(60)
         Do
