@@ -485,7 +485,6 @@ ErrHandler:
         End If
 
         Dim cmnu As ContextMenuStrip
-        Dim ltsi As ToolStripMenuItem
         Dim lTSTrip As ToolStrip
         Dim strCtrlName As String
         If SubLevel = 0 Then
@@ -501,14 +500,7 @@ ErrHandler:
             cmnu = f.ContextMenuStrip
             If cmnu IsNot Nothing Then
                 cl.Add(cmnu)
-                For Each tsItem As ToolStripItem In cmnu.Items
-                    If TypeOf tsItem Is ToolStripMenuItem Then
-                        ltsi = CType(tsItem, ToolStripMenuItem)
-                        strCtrlName = CreateXMLKey(ltsi.Name)
-                        ltsi.Text = GetLang(strCtrlName, ltsi.Text, ctrlname)
-                        InitSubMenuItems(ltsi, ctrlname)
-                    End If
-                Next
+                InitSubMenuItems(cmnu.Items, ctrlname)
             End If
         End If
 
@@ -537,14 +529,7 @@ ErrHandler:
                     ' The first item decides whether the whole strip is handled as menu items or
                     ' as plain items.
                     If TypeOf (lTSTrip.Items(0)) Is ToolStripMenuItem Then
-                        For Each tsItem As ToolStripItem In lTSTrip.Items
-                            If TypeOf tsItem Is ToolStripMenuItem Then
-                                ltsi = CType(tsItem, ToolStripMenuItem)
-                                strCtrlName = CreateXMLKey(ltsi.Name)
-                                ltsi.Text = GetLang(strCtrlName, ltsi.Text, ctrlname)
-                                InitSubMenuItems(ltsi, ctrlname)
-                            End If
-                        Next
+                        InitSubMenuItems(lTSTrip.Items, ctrlname)
                     Else
                         Dim lItem As ToolStripItem
                         For Each lItem In lTSTrip.Items
@@ -561,14 +546,7 @@ ErrHandler:
                     If Not cl.Contains(cmnu) Then
                         cl.Add(cmnu)
 
-                        For Each tsItem As ToolStripItem In cmnu.Items
-                            If TypeOf tsItem Is ToolStripMenuItem Then
-                                ltsi = CType(tsItem, ToolStripMenuItem)
-                                strCtrlName = CreateXMLKey(ltsi.Name)
-                                ltsi.Text = GetLang(strCtrlName, ltsi.Text, ctrlname)
-                                InitSubMenuItems(ltsi, ctrlname)
-                            End If
-                        Next
+                        InitSubMenuItems(cmnu.Items, ctrlname)
                     End If
                 End If
             End If
@@ -579,16 +557,16 @@ ErrHandler:
             End If
         Next
     End Sub
-    Private Sub InitSubMenuItems(ByVal mi As System.Windows.Forms.ToolStripMenuItem, ByVal strFormName As String)
+    Private Sub InitSubMenuItems(ByVal items As System.Windows.Forms.ToolStripItemCollection, ByVal strFormName As String)
         Dim root As Object
         Dim smi As System.Windows.Forms.ToolStripMenuItem
         Dim strName As String
-        For Each root In mi.DropDownItems
+        For Each root In items
             If TypeOf (root) Is System.Windows.Forms.ToolStripMenuItem Then
                 smi = CType(root, System.Windows.Forms.ToolStripMenuItem)
                 strName = CreateXMLKey(smi.Name)
                 smi.Text = GetLang(strName, smi.Text, strFormName)
-                InitSubMenuItems(smi, strFormName)
+                InitSubMenuItems(smi.DropDownItems, strFormName)
             End If
         Next
     End Sub
@@ -723,6 +701,7 @@ ErrHandler:
         If System.IO.File.Exists(sFile) Then Return sFile
         Return System.IO.Path.Combine(My.Application.Info.DirectoryPath, "RegexSyntax.xml")
     End Function
+
 
     Public Function GetPlatformType() As PlatFormTypes
 
