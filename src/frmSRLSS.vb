@@ -487,8 +487,7 @@ ErrHandler:
         If Not chkRegEx.Checked Then
             tslbl1.Text = GetLang("Replacing", "Ersetzt ", Me) & " " & s
             If chkHoleWord.Checked Then
-                Dim repl As String = txtreplace.Text
-                s = Regex.Replace(s, "(?<=^|[ ,.;])" & Regex.Escape(txtSearch.Text) & "(?=$|[ ,.;])", Function(m As Match) repl, If(chkOptionCompare.Checked, RegexOptions.None, RegexOptions.IgnoreCase))
+                s = ReplaceWholeWord(s, txtSearch.Text, txtreplace.Text, chkOptionCompare.Checked)
             Else
                 s = Replace(s, txtSearch.Text, txtreplace.Text, , , If(chkOptionCompare.Checked, CompareMethod.Binary, CompareMethod.Text))
             End If

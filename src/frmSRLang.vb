@@ -482,8 +482,7 @@ Friend Class frmSRLang
                         ' only occurrences bounded like in ChkFoundWholeWord. Binary is
                         ' case-sensitive and Text ignores case, matching chkOptionCompare.
                         If chkHoleWord.Checked Then
-                            Dim repl As String = txtreplace.Text
-                            nFind.Text = Regex.Replace(nFind.Text, "(?<=^|[ ,.;])" & Regex.Escape(txtSearch.Text) & "(?=$|[ ,.;])", Function(m As Match) repl, If(chkOptionCompare.Checked, RegexOptions.None, RegexOptions.IgnoreCase))
+                            nFind.Text = ReplaceWholeWord(nFind.Text, txtSearch.Text, txtreplace.Text, chkOptionCompare.Checked)
                         Else
                             nFind.Text = Replace(nFind.Text, txtSearch.Text, txtreplace.Text, 1, -1, If(chkOptionCompare.Checked, CompareMethod.Binary, CompareMethod.Text))
                         End If

@@ -702,6 +702,14 @@ ErrHandler:
         Return System.IO.Path.Combine(My.Application.Info.DirectoryPath, "RegexSyntax.xml")
     End Function
 
+    ''' <summary>
+    ''' Replaces only the occurrences of search that stand as a whole word, bounded by the text's
+    ''' ends or by a space, comma, period or semicolon, as the search windows' ChkFoundWholeWord
+    ''' counts them. The replacement is taken as plain text.
+    ''' </summary>
+    Friend Function ReplaceWholeWord(ByVal text As String, ByVal search As String, ByVal replacement As String, ByVal matchCase As Boolean) As String
+        Return System.Text.RegularExpressions.Regex.Replace(text, "(?<=^|[ ,.;])" & System.Text.RegularExpressions.Regex.Escape(search) & "(?=$|[ ,.;])", Function(m As System.Text.RegularExpressions.Match) replacement, If(matchCase, System.Text.RegularExpressions.RegexOptions.None, System.Text.RegularExpressions.RegexOptions.IgnoreCase))
+    End Function
 
     Public Function GetPlatformType() As PlatFormTypes
 
