@@ -40,6 +40,7 @@ Partial Public Class clsDBRep
         Catch ex As Exception
             Throw New ApplicationException("clsDBRep.getMaxLSID Error ", ex)
         Finally
+            If cmdMaxID IsNot Nothing Then cmdMaxID.Dispose()
             If ConWasClosed Then Me.ConMed.Close()
             cmdMaxID = Nothing
         End Try
@@ -63,6 +64,7 @@ Partial Public Class clsDBRep
         Catch ex As Exception
             Throw New ApplicationException("clsDBRep.ExecuteScalarInt Error!", ex)
         Finally
+            If cmdSc IsNot Nothing Then cmdSc.Dispose()
             If boolClosed Then Me.ConMed.Close()
             cmdSc = Nothing
         End Try
@@ -113,6 +115,7 @@ Partial Public Class clsDBRep
         Catch ex As Exception
             Throw New ApplicationException("clsDBRep.ExecuteCommand Error!", ex)
         Finally
+            If Cmd IsNot Nothing Then Cmd.Dispose()
             If boolClosed Then Me.ConMed.Close()
             Cmd = Nothing
         End Try
@@ -140,6 +143,7 @@ Partial Public Class clsDBRep
         Catch ex As Exception
             Throw New ApplicationException("clsDBRep.getMaxFavFolderID Error", ex)
         Finally
+            If cmdMaxID IsNot Nothing Then cmdMaxID.Dispose()
             If ConWasClosed Then Me.ConMed.Close()
             cmdMaxID = Nothing
         End Try
