@@ -410,11 +410,11 @@ Partial Public Class clsDBRep
     Friend Function UpdateSymptomText(ByVal ID As Integer, ByVal Text As String, Optional ByVal KTID As Object = Nothing, Optional ByRef dTrans As SQLiteTransaction = Nothing) As Integer
         gStatus = "clsDBRep.UpdateSymptomText Start"
         If Not IsNothing(KTID) AndAlso Not IsDBNull(KTID) AndAlso CInt(KTID) = 0 Then KTID = DBNull.Value
-        gStatus = "clsDBRep.UpdateSymptomText Query Update Symptome set Symptome.text = ? where Id = ?"
+        gStatus = "clsDBRep.UpdateSymptomText Query Update Symptome set text = ? where Id = ?"
         Dim dbCom As SQLiteCommand
         Dim _openHere As Boolean = False
         Try
-            dbCom = New SQLiteCommand("Update Symptome set Symptome.text = ? where Id = ?", Me.ConMed)
+            dbCom = New SQLiteCommand("Update Symptome set text = ? where Id = ?", Me.ConMed)
             dbCom.Transaction = CType(dTrans, SQLiteTransaction)
             ' The ? placeholders are positional, so parameters must be added in the order they
             ' appear in the SQL: text first, then ID.

@@ -104,15 +104,15 @@ Friend Class frmAddSympt
 
         If ex = "OK" Then
             KTRow = CheckKoerperTeile(False)
-            If Not CType(lstSymptome.SelectedItem, DataRowView) Is Nothing AndAlso lstSymptome.Text = lstSymptome.Text Then
+            If Not CType(lstSymptome.SelectedItem, DataRowView) Is Nothing AndAlso lstSymptome.Text = lstSymptome.GetItemText(lstSymptome.SelectedItem) Then
                 Try
                     SympRow = _clsdbRep.Symptome.FindByID(CInt(lstSymptome.SelectedValue))
                 Catch ex As Exception
                     SympRow = Nothing
                 End Try
             End If
-            ' Nothing is selected in the list, so the typed text is looked up by exact text within
-            ' the chosen body part.
+            ' Nothing is selected in the list, or the text no longer is the selected symptom's, so the
+            ' typed text is looked up by exact text within the chosen body part.
             If SympRow Is Nothing Then
                 Dim strSympt As String = lstSymptome.Text
                 If strSympt <> "" Then

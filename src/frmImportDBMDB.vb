@@ -430,7 +430,7 @@ IMPORTEND:
             If InStr(1, dRowDest.Beschreibung, drSource.Beschreibung) = 0 Then
                 dRowDest.Beschreibung = dRowDest.Beschreibung & drSource.Beschreibung
             End If
-        ElseIf Not IsDBNull(drSource.Beschreibung) Then
+        ElseIf Not drSource.IsBeschreibungNull Then
             dRowDest.Beschreibung = drSource.Beschreibung
         End If
     End Sub

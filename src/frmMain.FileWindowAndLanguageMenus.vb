@@ -300,7 +300,9 @@ Partial Friend Class frmMain
 
     Private Sub mnuInsertTestData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuInsertTestData.Click
         Dim i As Int32
-        Dim iMedCount As Integer = InputBox(GetLang("MedNumber", "Anzahl der Medikamente", Me), "Test", "10")
+        Dim iMedCount As Integer
+        ' Cancel gives "", which is no number, so nothing is inserted.
+        If Not Integer.TryParse(InputBox(GetLang("MedNumber", "Anzahl der Medikamente", Me), "Test", "10"), iMedCount) Then Exit Sub
         ' Eleven slots (0..10). Slot 10 stays Nothing, so Int(Rnd(1) * 11) picks 0..10 and about
         ' one symptom in eleven gets no body part.
         Dim arrKT(10) As dsRep.KoerperTeileRow
@@ -578,8 +580,11 @@ Partial Friend Class frmMain
         If Not IsNothing(_SelMenuFav) Then
             If _SelMenuFav.isFolder Then
                 lNewFolder = InputBox(GetLang("NewName", "Neuer Name", "general"), _SelMenuFav.Caption, _SelMenuFav.Caption)
-                _SelMenuFav.Caption = lNewFolder
-                _clsdbRep.UpdateFolder(_SelMenuFav.FolderRow, lNewFolder)
+                ' InputBox returns "" on Cancel, so cancelling keeps the old name.
+                If lNewFolder <> "" Then
+                    _SelMenuFav.Caption = lNewFolder
+                    _clsdbRep.UpdateFolder(_SelMenuFav.FolderRow, lNewFolder)
+                End If
             Else
                 MsgBox(GetLang("MedCanBeRenamedOnlyInTreeview", "Medikament kann nur im Treeview umbenannt werden!", "general"))
             End If

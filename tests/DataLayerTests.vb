@@ -29,6 +29,7 @@ Public Class DataLayerTests
         a.insertSymptomIntoSofMed(a.InsertSymptom("Kopf schmerzt", a.InsertKT("Kopf")), med)
         a.SaveChanges(False, False)
         Assert.False(a.HasChanges)
+        Assert.Equal(1, a.UpdateSymptomText(med.GetSymptomeOFMedikamentRows()(0).SymptomID, "Kopf pocht"))
 
         Dim b = Open(file)
         Dim bm = b.Medikamente.FindByID(med.ID)
@@ -36,7 +37,7 @@ Public Class DataLayerTests
         Assert.Equal(30, bm.PotenzMax)
         Assert.Equal("Schock", bm.GetLeitsymptomeOfMedikamentRows()(0).LeitsymptomeRow.Name)
         Dim sympt = bm.GetSymptomeOFMedikamentRows()(0).SymptomeRow
-        Assert.Equal("Kopf schmerzt", sympt.Text)
+        Assert.Equal("Kopf pocht", sympt.Text)
         Assert.Equal("Kopf", sympt.KoerperTeileRow.Name)
     End Sub
 

@@ -308,6 +308,10 @@ Public Class MainWindowJobsTests
         User.Click(User.WaitFor("frmEditFav"), "umbenennen")
         User.AnswerInput(r.T & "Neu")
         Assert.Equal(r.T & "Neu", User.Ui(Function() folder.Text))
+        ' The favourites context menu's umbenennen on that folder: Cancel keeps the name too.
+        User.Start(Sub() m.cmnuFavRename.PerformClick())
+        User.AnswerInput(Nothing)
+        Assert.Equal(r.T & "Neu", User.Ui(Function() folder.Text))
 
         User.Ui(Sub() m.mnuSaveDB.PerformClick())
         Dim db = User.Ui(Function() m._clsdbRep)
