@@ -125,7 +125,7 @@ Public Class MainWindowTests
         Dim deadline = Now.AddSeconds(20)
         Do Until User.Ui(Function() m.mnuInstances.DropDownItems.Cast(Of ToolStripItem)().Any(Function(i) TypeOf i.Tag Is frmMain AndAlso Not before.Contains(CType(i.Tag, frmMain))))
             If Now > deadline Then Throw New TimeoutException("The new window did not open.")
-            If User.Ui(Function() Application.OpenForms.OfType(Of Form)().Any(Function(x) x.Visible AndAlso x.GetType().Name = "MessageBoxForm")) Then User.Answer("OK")
+            If User.Ui(Function() Application.OpenForms.OfType(Of Form)().Any(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm")) Then User.Answer("OK")
             Thread.Sleep(100)
         Loop
         Return User.Ui(Function() Application.OpenForms.OfType(Of frmMain)().Single(Function(f) Not before.Contains(f)))
@@ -141,7 +141,7 @@ Public Class MainWindowTests
         Dim deadline = Now.AddSeconds(20)
         Do Until User.Ui(Function() m.lclsDBRep.FileName = fileName AndAlso m.tvMed.Nodes.Count > 0 AndAlso m.tvMed.Nodes(0).Text.Contains(fileName))
             If Now > deadline Then Throw New TimeoutException("The database did not open.")
-            If User.Ui(Function() Application.OpenForms.OfType(Of Form)().Any(Function(x) x.Visible AndAlso x.GetType().Name = "MessageBoxForm")) Then User.Answer("OK")
+            If User.Ui(Function() Application.OpenForms.OfType(Of Form)().Any(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm")) Then User.Answer("OK")
             Thread.Sleep(100)
         Loop
     End Sub
@@ -404,7 +404,7 @@ Public Class MainWindowTests
         Click(m.mnuCloseAllInstances)
         User.Answer("Cancel")
         User.Idle()
-        Assert.False(User.Ui(Function() Application.OpenForms.OfType(Of Form)().Any(Function(x) x.Visible AndAlso x.GetType().Name = "MessageBoxForm")))
+        Assert.False(User.Ui(Function() Application.OpenForms.OfType(Of Form)().Any(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm")))
         Assert.True(User.Ui(Function() w.Visible AndAlso Not w.IsDisposed))
         Assert.Single(WindowItems(m))
         ' Yes saves the window's database and closes it.
